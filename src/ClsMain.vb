@@ -34,10 +34,10 @@ Public Class ClsMain
 		Dim sPath As String = ""
 
 		sPath = Assembly.GetEntryAssembly.GetName.CodeBase
-		' CodeBase is a file URI, and the prefix is stripped without regard to case before the
-		' folder is taken.
-		sPath = Replace(sPath, "file:///", "", , , CompareMethod.Text)
-		sPath = p0DashPath(p0GetPathInfo(sPath, "PathName"))
+		' CodeBase is a file URI; its local path is taken before the folder is, and the folder ends
+		' with the platform's separator.
+		sPath = New Uri(sPath).LocalPath
+		sPath = p0DashPath(p0GetPathInfo(sPath, "PathName"), Path.DirectorySeparatorChar)
 
 		Return sPath
 	End Function
