@@ -1,0 +1,19 @@
+Public Class StartTests
+    <Fact>
+    Public Sub MainWindowOpensWithItsChildWindowsAndTheTemplate()
+        Ui.Run(Sub()
+                   Dim Main As MdiMain = Ui.StartMain()
+                   Try
+                       Assert.Equal(3, Main.MdiChildren.Length)
+                       Assert.True(MyProject.Forms.FrmSrcFile.Visible AndAlso MyProject.Forms.FrmBkSrc.Visible AndAlso MyProject.Forms.FrmBkTgt.Visible)
+                       Dim Target As SpreadsheetGear.IWorkbook = MyProject.Forms.FrmBkTgt.BkMain.ActiveWorkbook
+                       Assert.Equal(2, Target.Worksheets.Count)
+                       Assert.Equal("提取结果统计表", Target.Worksheets(1).Name)
+                       Assert.Equal(0, MyProject.Forms.FrmBkTgt.BkMain.ActiveTabIndex)
+                       Assert.Equal(Application.ProductName, Main.Text)
+                   Finally
+                       Ui.CloseMain()
+                   End Try
+               End Sub)
+    End Sub
+End Class
