@@ -164,6 +164,14 @@ Partial Public Class MdiMain
         ShowStatus()
     End Sub
 
+    ''' <summary>
+    ''' Under Mono a child window that becomes active raises no Activated of its own, so the menus
+    ''' follow the active child from here too.
+    ''' </summary>
+    Private Sub MdiMain_MdiChildActivate(sender As Object, e As EventArgs) Handles Me.MdiChildActivate
+        If InitOk AndAlso Not Disposing Then SetStatus()
+    End Sub
+
     Private Sub MdiMain_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
         DeInitMe()
     End Sub

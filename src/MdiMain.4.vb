@@ -427,9 +427,8 @@ Partial Public Class MdiMain
                             If K < 1 Then
                                 R0 = DrS0
                             End If
+                            K = K + 1
                         End If
-
-                        K = K + 1
                     End If
                 Next I
 
@@ -464,9 +463,10 @@ Partial Public Class MdiMain
             Case K <= 0
                 Call ClsMain.p0VBBeep("")
             Case K = 1
-                ' Removing the grid row also removes it from the bound view and table. The numbers
-                ' are then rewritten through the grid cells to close the gap.
-                FrmSrcFile.GrdSrcFile.Rows.Remove(FrmSrcFile.GrdSrcFile.SelectedRows(0))
+                ' The selected row is deleted from the bound view, and so from the table (the grid's
+                ' own row removal leaves the table as it was under Mono). The numbers are then
+                ' rewritten through the grid cells to close the gap.
+                DvSrcFile(FrmSrcFile.GrdSrcFile.SelectedRows(0).Index).Delete()
                 FrmSrcFile.GrdSrcFile.Refresh()
 
                 ' Nothing may be selected after the removal. The last row is then selected so

@@ -117,6 +117,13 @@ Friend Module Ui
         Return Found
     End Function
 
+    ''' <summary>Clicks a menu item or toolbar button as a person does; it must be enabled.</summary>
+    Sub Click(ByVal Item As ToolStripItem)
+        Assert.True(Item.Enabled, Item.Name & " is disabled")
+        Item.PerformClick()
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>Starts the main window as the program does, through its default instance.</summary>
     Function StartMain() As MdiMain
         MyProject.Forms.MdiMain.Show()
