@@ -12,6 +12,7 @@ Friend Module Ui
     Private ReadOnly Answers As New List(Of Func(Of Form, Boolean))
     ' What a window's handler threw while the message loop ran it (WinForms would end the program).
     Private LoopFailure As Exception
+    Private ModalSince As Date = Date.MaxValue
 
     ''' <summary>
     ''' Does nothing: run as the test domain's entry assembly, it makes this folder, where the
@@ -62,13 +63,21 @@ Friend Module Ui
     End Sub
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
-        If Answers.Count = 0 Then Return
-        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Open.Modal AndAlso Open.Visible AndAlso Answers.Count > 0 AndAlso Answers(0)(Open) Then
-                Answers.RemoveAt(0)
-                Return
-            End If
-        Next
+        Dim Open As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(F) F.Modal AndAlso F.Visible)
+        If Open Is Nothing Then
+            ModalSince = Date.MaxValue
+            Return
+        End If
+        If Answers.Count > 0 AndAlso Answers(0)(Open) Then
+            Answers.RemoveAt(0)
+            ModalSince = Date.MaxValue
+        ElseIf ModalSince = Date.MaxValue Then
+            ModalSince = Date.Now
+        ElseIf (Date.Now - ModalSince).TotalSeconds > 20 Then
+            ' A dialog nobody answers would hang the run: it fails the test instead.
+            LoopFailure = If(LoopFailure, New TimeoutException("Unanswered dialog: " & Open.Text))
+            Open.Close()
+        End If
     End Sub
 
     ''' <summary>Answers the next TFATDlgInput: types Text and presses 确定 (or 取消).</summary>
@@ -99,9 +108,15 @@ Friend Module Ui
 
     ''' <summary>Answers the next file dialog (Mono's is a managed form): types the names and presses Open/Save.</summary>
     Sub AnswerFileDialog(ByVal ParamArray Names As String())
+        AnswerFileDialog(Nothing, Names)
+    End Sub
+
+    ''' <summary>The same; Seen gets the name the dialog offered.</summary>
+    Sub AnswerFileDialog(ByVal Seen As List(Of String), ByVal ParamArray Names As String())
         Answer(Function(F)
                    If Not F.GetType().FullName.Contains("DialogForm") Then Return False
                    Dim NameBox As ComboBox = AllControls(F).OfType(Of ComboBox)().First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown AndAlso C.GetType() Is GetType(ComboBox))
+                   If Seen IsNot Nothing Then Seen.Add(NameBox.Text)
                    NameBox.Text = If(Names.Length = 1, Names(0), String.Join(" ", Names.Select(Function(N) """" & N & """")))
                    AllControls(F).OfType(Of Button)().First(Function(B) B.Text = "Open" OrElse B.Text = "Save").PerformClick()
                    Return True
