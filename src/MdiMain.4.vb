@@ -507,6 +507,11 @@ Partial Public Class MdiMain
                     DtT0.Rows(I).Item("FileMsg") = DBNull.Value
                 Next I
 
+                ' Under Mono the rebinding below drops the old selection row by row, each time
+                ' raising SelectionChanged against the new view; dropping it here keeps those
+                ' events on the old view.
+                FrmSrcFile.GrdSrcFile.ClearSelection()
+
                 DvSrcFile.Dispose()
                 DvSrcFile = Nothing
                 DtSrcFile.Dispose()

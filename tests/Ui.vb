@@ -159,7 +159,7 @@ Friend Module Ui
         Return Folder
     End Function
 
-    ''' <summary>Writes an .xls, one array of "B3=value" entries per sheet; numeric text is stored as a number.</summary>
+    ''' <summary>Writes an .xls, one array of "B3=value" entries per sheet; numeric text is stored as a number, "'85" as text.</summary>
     Function MakeBook(ByVal FileName As String, ByVal ParamArray Sheets As String()()) As String
         Dim Book As New NPOI.HSSF.UserModel.HSSFWorkbook()
         For I As Integer = 0 To Sheets.Length - 1
@@ -171,6 +171,8 @@ Friend Module Ui
                 Dim Number As Double
                 If Double.TryParse(Entry.Substring(At + 1), Number) Then
                     Row.CreateCell(Ref.Col).SetCellValue(Number)
+                ElseIf Entry.Substring(At + 1).StartsWith("'") Then
+                    Row.CreateCell(Ref.Col).SetCellValue(Entry.Substring(At + 2))
                 Else
                     Row.CreateCell(Ref.Col).SetCellValue(Entry.Substring(At + 1))
                 End If
