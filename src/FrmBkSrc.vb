@@ -46,7 +46,8 @@ Public Class FrmBkSrc
    End Sub
 
    ''' <summary>
-   ''' Clicking in the view focuses this form, so it becomes the active document window.
+   ''' Clicking in the view activates this form (under Mono focusing it does not), so it becomes
+   ''' the active document window.
    ''' </summary>
    Private Sub BkMain_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles BkMain.MouseDown
       '============================================================
@@ -55,7 +56,7 @@ Public Class FrmBkSrc
       'System.Windows.Forms.MouseEventArgs  e   包括事件信息
       '============================================================
 
-      Me.Focus()
+      Me.Activate()
    End Sub
 
    Private Sub BkMain_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles BkMain.KeyDown

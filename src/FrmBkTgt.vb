@@ -67,7 +67,8 @@ Public Class FrmBkTgt
    End Sub
 
    ''' <summary>
-   ''' Clicking in the view focuses this form, so it becomes the active document window.
+   ''' Clicking in the view activates this form (under Mono focusing it does not), so it becomes
+   ''' the active document window.
    ''' </summary>
    Private Sub BkMain_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles BkMain.MouseDown
       '============================================================
@@ -76,7 +77,7 @@ Public Class FrmBkTgt
       'System.Windows.Forms.MouseEventArgs  e   包括事件信息
       '============================================================
 
-      Me.Focus()
+      Me.Activate()
    End Sub
 
    Private Sub MnuEditCopy_Click(sender As Object, e As System.EventArgs) Handles MnuEditCopy.Click

@@ -41,7 +41,7 @@ Public Class FrmSrcFile
     End Sub
 
     Private Sub GrdSrcFile_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GrdSrcFile.MouseDown
-        Me.Focus()
+        Me.Activate()
     End Sub
 
     Private Sub GrdSrcFile_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrdSrcFile.SelectionChanged

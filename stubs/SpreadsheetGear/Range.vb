@@ -182,6 +182,7 @@ Namespace SpreadsheetGear
                 If Value AndAlso (RowCount > 1 OrElse ColumnCount > 1) Then
                     NpoiSheet.AddMergedRegion(New CellRangeAddress(First.R1, First.R2, First.C1, First.C2))
                 End If
+                Sheet.Book.CellsChanged()
             End Set
         End Property
 
@@ -280,6 +281,7 @@ Namespace SpreadsheetGear
                     Cell.CellStyle = Sheet.Book.DeriveStyle(Cell.CellStyle, Format, Fill)
                 Next
             Next
+            Sheet.Book.CellsChanged()
         End Sub
 
         Public ReadOnly Property Interior As IInterior Implements IRange.Interior

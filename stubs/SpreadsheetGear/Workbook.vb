@@ -59,6 +59,8 @@ Namespace SpreadsheetGear
 
         ''' <summary>The active cell, the selection or the active sheet changed.</summary>
         Friend Event SelectionChanged()
+        ''' <summary>Cells, styles or structure changed: the views draw anew.</summary>
+        Friend Event ContentChanged()
         ''' <summary>An edit of a protected sheet was refused.</summary>
         Friend Event EditRefused()
 
@@ -80,6 +82,7 @@ Namespace SpreadsheetGear
 
         Friend Sub CellsChanged()
             If EvaluatorCache IsNot Nothing Then EvaluatorCache.ClearAllCachedResultValues()
+            RaiseEvent ContentChanged()
         End Sub
 
         Friend Sub OnSelectionChanged()

@@ -100,6 +100,7 @@ Namespace SpreadsheetGear.Windows.Forms
                 If Book IsNot Nothing Then
                     RemoveHandler Book.SelectionChanged, AddressOf Book_SelectionChanged
                     RemoveHandler Book.EditRefused, AddressOf Book_EditRefused
+                    RemoveHandler Book.ContentChanged, AddressOf Invalidate
                 End If
                 Book = CType(Value, Workbook)
                 TopRow = 0
@@ -107,6 +108,7 @@ Namespace SpreadsheetGear.Windows.Forms
                 If Book IsNot Nothing Then
                     AddHandler Book.SelectionChanged, AddressOf Book_SelectionChanged
                     AddHandler Book.EditRefused, AddressOf Book_EditRefused
+                    AddHandler Book.ContentChanged, AddressOf Invalidate
                 End If
                 Invalidate()
             End Set
