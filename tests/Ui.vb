@@ -80,11 +80,12 @@ Friend Module Ui
         End If
     End Sub
 
-    ''' <summary>Answers the next TFATDlgInput: types Text and presses 确定 (or 取消).</summary>
-    Sub AnswerInput(ByVal Text As String, Optional ByVal Ok As Boolean = True)
+    ''' <summary>Answers the next TFATDlgInput: types Text and presses 确定 (or 取消); Seen gets the text it offered.</summary>
+    Sub AnswerInput(ByVal Text As String, Optional ByVal Ok As Boolean = True, Optional ByVal Seen As List(Of String) = Nothing)
         Answer(Function(F)
                    Dim Dlg As TFATDlgInput = TryCast(F, TFATDlgInput)
                    If Dlg Is Nothing Then Return False
+                   If Seen IsNot Nothing Then Seen.Add(Dlg.TxtInputStr.Text)
                    Dlg.TxtInputStr.Text = Text
                    ButtonOf(Dlg, If(Ok, 1, 2)).PerformClick()
                    Return True
