@@ -188,7 +188,7 @@ Namespace SpreadsheetGear
 
         ''' <summary>
         ''' Set works like typed input: "" empties the cell, "=..." is a formula, numeric text a
-        ''' number, anything else text.
+        ''' number, anything else text; a cell formatted as text ("@") takes it all as text.
         ''' </summary>
         Public Property Formula As String Implements IRange.Formula
             Get
@@ -208,7 +208,9 @@ Namespace SpreadsheetGear
                             Continue For
                         End If
                         Dim Cell As ICell = Sheet.GetCell(R, C, True)
-                        If Text.StartsWith("=") AndAlso Text.Length > 1 Then
+                        If Cell.CellStyle.GetDataFormatString() = "@" Then
+                            Cell.SetCellValue(Text)
+                        ElseIf Text.StartsWith("=") AndAlso Text.Length > 1 Then
                             Cell.SetCellFormula(Text.Substring(1))
                         ElseIf Double.TryParse(Text, NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.CurrentCulture, Number) Then
                             Cell.SetCellValue(Number)
