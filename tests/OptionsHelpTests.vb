@@ -1,0 +1,146 @@
+''' <summary>Issue: option groups, view and window menus, and Help (about, usage, registration).</summary>
+Public Class OptionsHelpTests
+    <Fact>
+    Public Sub OptionGroupsCheckOneItemInMenuAndToolbarAndComeBackAfterARestart()
+        Ui.Run(Sub()
+                   Dim Main As MdiMain = Ui.StartMain()
+                   Try
+                       Ui.Click(Main.MnuToolBkFormatSame)
+                       Ui.Click(Main.TlbToolTitlePosTop)
+                       Ui.Click(Main.MnuToolTgtExpSheetsDataOnly)
+                       Assert.Equal({True, False, True, False}, {Main.TlbToolBkFormatSame.Checked, Main.MnuToolBkFormatDiff.Checked, Main.MnuToolTitlePosTop.Checked, Main.MnuToolTitlePosLeft.Checked})
+                       Ui.CloseMain()
+                       Main = Ui.StartMain()
+                       Assert.Equal({True, True, True, True}, {Main.MnuToolBkFormatSame.Checked, Main.TlbToolTitlePosTop.Checked, Main.MnuToolTgtExpSheetsDataOnly.Checked, Main.TlbToolTgtExpSheetsDataOnly.Checked})
+                       Assert.False(Main.MnuToolTitlePosNone.Checked OrElse Main.MnuToolTgtExpSheetsDataAndStat.Checked)
+                   Finally
+                       Ui.Click(Main.MnuToolBkFormatDiff)
+                       Ui.Click(Main.MnuToolTitlePosLeft)
+                       Ui.Click(Main.MnuToolTgtExpSheetsDataAndStat)
+                       Ui.CloseMain()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ToolbarAndStatusBarHideLayOutAgainAndStayHidden()
+        Ui.Run(Sub()
+                   Dim Main As MdiMain = Ui.StartMain()
+                   Try
+                       Dim Height As Integer = MyProject.Forms.FrmSrcFile.Height
+                       Ui.Click(Main.MnuViewTlbsMain)
+                       Ui.Click(Main.MnuViewStbsMain)
+                       Assert.False(Main.TlbsMain.Visible OrElse Main.StbsMain.Visible)
+                       Assert.True(MyProject.Forms.FrmSrcFile.Height > Height)
+                       Ui.CloseMain()
+                       Main = Ui.StartMain()
+                       Assert.False(Main.MnuViewTlbsMain.Checked OrElse Main.TlbsMain.Visible OrElse Main.StbsMain.Visible)
+                   Finally
+                       Ui.Click(Main.MnuViewTlbsMain)
+                       Ui.Click(Main.MnuViewStbsMain)
+                       Ui.CloseMain()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WindowMenuActivatesLaysOutAndClosingOnlyMinimises()
+        Ui.Run(Sub()
+                   Dim Main As MdiMain = Ui.StartMain()
+                   Try
+                       Ui.Click(Main.MnuWindowFrmBkTgt)
+                       Assert.Same(MyProject.Forms.FrmBkTgt, Main.ActiveMdiChild)
+                       Assert.True(Main.MnuWindowFrmBkTgt.Checked AndAlso Not Main.MnuWindowFrmSrcFile.Checked)
+                       Dim Place As Drawing.Point = MyProject.Forms.FrmBkSrc.Location
+                       MyProject.Forms.FrmBkSrc.Location = New Drawing.Point(5, 5)
+                       Ui.Click(Main.TlbWindowAutoLayout)
+                       Assert.Equal(Place, MyProject.Forms.FrmBkSrc.Location)
+                       MyProject.Forms.FrmSrcFile.Close()
+                       Assert.False(MyProject.Forms.m_FrmSrcFile.IsDisposed)
+                       Assert.Equal(FormWindowState.Minimized, MyProject.Forms.FrmSrcFile.WindowState)
+                   Finally
+                       Ui.CloseMain()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsProductVersionCopyrightAndTheUnregisteredState()
+        Ui.Run(Sub()
+                   Dim Main As MdiMain = Ui.StartMain()
+                   Try
+                       Dim Said As New List(Of String)
+                       Ui.AnswerAlert(1, Said)
+                       Ui.Click(Main.MnuHelpAppAbout)
+                       Dim Program As Reflection.Assembly = GetType(MdiMain).Assembly
+                       Assert.Contains("产品：" & Program.GetCustomAttributes(GetType(Reflection.AssemblyProductAttribute), False).Cast(Of Reflection.AssemblyProductAttribute)().Single().Product, Said(0))
+                       Assert.Contains("版本：" & Program.GetName().Version.ToString(), Said(0))
+                       Assert.Contains("Copyright(C) Xinghe Team", Said(0))
+                       Assert.Contains("未注册，一次提取数据的行数不能超过10行。", Said(0))
+                   Finally
+                       Ui.CloseMain()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UsageOpensTheReadMeWithTheProgramAssociatedWithDoc()
+        Ui.Run(Sub()
+                   Dim Dir As String = Ui.NewFolder()
+                   Dim Record As String = Path.Combine(Dir, "opened.txt")
+                   Dim Opener As String = Path.Combine(Dir, "opener.sh")
+                   File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" > '" & Record & "'" & vbLf)
+                   Process.Start("chmod", "+x " & Opener).WaitForExit()
+                   Dim Classes As Microsoft.Win32.RegistryKey = My.Computer.Registry.ClassesRoot
+                   Classes.CreateSubKey(".doc").SetValue("", "AlraTixTest.Doc")
+                   Classes.CreateSubKey("AlraTixTest.Doc\Shell\Open\Command").SetValue("", """" & Opener & """ ""%1""")
+                   Dim Main As MdiMain = Ui.StartMain()
+                   Try
+                       Ui.Click(Main.MnuHelpAppUsage)
+                       Dim Waited As Integer = 0
+                       While Not File.Exists(Record) AndAlso Waited < 50
+                           Threading.Thread.Sleep(100)
+                           Waited += 1
+                       End While
+                       Assert.Equal(ClsMain.p0GetAppPath() & "AlraTixReadMe.doc", File.ReadAllText(Record).Trim())
+                       Assert.True(File.Exists(File.ReadAllText(Record).Trim()))
+                   Finally
+                       Ui.CloseMain()
+                       Classes.DeleteSubKeyTree("AlraTixTest.Doc")
+                       Classes.DeleteSubKeyTree(".doc")
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RegistrationShowsTheNumberAndNotesAndRefusesAWrongCode()
+        Ui.Run(Sub()
+                   Dim Main As MdiMain = Ui.StartMain()
+                   Dim Shown As New List(Of String)
+                   Try
+                       Ui.Answer(Function(F)
+                                     Dim Dlg As FrmAppRegist = TryCast(F, FrmAppRegist)
+                                     If Dlg Is Nothing Then Return False
+                                     Shown.Add(Dlg.TxtAppHardKey.Text)
+                                     Shown.Add(Dlg.TxtAppNotes.Text)
+                                     Dlg.TxtAppRegistCode.Text = " 1234 "
+                                     Dlg.CmdRegist.PerformClick()
+                                     Shown.Add(Dlg.LblMsg.Text)
+                                     Dlg.CmdReturn.PerformClick()
+                                     Return True
+                                 End Function)
+                       Ui.Click(Main.MnuHelpAppRegist)
+                       Assert.Matches("^\d{4}-\d{4}-\d{4}-\d{4}$", Shown(0))
+                       Assert.Equal(ClsMain.p0GetAppRegistNo(), Shown(0))
+                       Assert.Equal(MySettings.Default.AppNotes, Shown(1))
+                       Assert.Contains("错误", Shown(2))
+                       Assert.Equal("1234", MySettings.Default.AppRegistCode)
+                       Assert.False(Main.AppRegistIf)
+                   Finally
+                       MySettings.Default.AppRegistCode = ""
+                       MySettings.Default.Save()
+                       Ui.CloseMain()
+                   End Try
+               End Sub)
+    End Sub
+End Class
