@@ -29,7 +29,6 @@ Friend Module Ui
             Dim UiThread As New Thread(Sub()
                                        AddHandler Application.ThreadException, Sub(S, E) LoopFailure = If(LoopFailure, E.Exception)
                                        Invoker = New Control()
-                                       Invoker.CreateControl()
                                        Dim Handle As IntPtr = Invoker.Handle
                                        Dim Answerer As New System.Windows.Forms.Timer With {.Interval = 200}
                                        AddHandler Answerer.Tick, AddressOf AnswerDialogs

@@ -7,7 +7,7 @@ Imports System.IO
 Namespace System.Management
 
     Public Class ManagementObject
-        Private ReadOnly Props As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+        Private ReadOnly Props As Dictionary(Of String, Object)
 
         Friend Sub New(ByVal Values As Dictionary(Of String, Object))
             Props = Values
