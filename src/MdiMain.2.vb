@@ -158,7 +158,9 @@ Partial Public Class MdiMain
         InitMe()
         Me.Visible = True
         WindowAutoLayout()
-        FrmSrcFile.Focus()
+        ' The list window is activated once loading is over: under Mono neither focusing it nor
+        ' activating it from within Load makes it the active child.
+        BeginInvoke(Sub() FrmSrcFile.Activate())
 
         SetStatus()
         ShowStatus()

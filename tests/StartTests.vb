@@ -11,6 +11,8 @@ Public Class StartTests
                        Assert.Equal("提取结果统计表", Target.Worksheets(1).Name)
                        Assert.Equal(0, MyProject.Forms.FrmBkTgt.BkMain.ActiveTabIndex)
                        Assert.Equal(Application.ProductName, Main.Text)
+                       Assert.Same(MyProject.Forms.FrmSrcFile, Main.ActiveMdiChild)
+                       Assert.True(Main.MnuExecAddSrcFile.Enabled)
                    Finally
                        Ui.CloseMain()
                    End Try
