@@ -47,20 +47,16 @@ Public Class OptionsHelpTests
     Public Sub WindowMenuActivatesLaysOutAndClosingOnlyMinimises()
         Ui.Run(Sub()
                    Dim Main As MdiMain = Ui.StartMain()
-                   Try
-                       Ui.Click(Main.MnuWindowFrmBkTgt)
-                       Assert.Same(MyProject.Forms.FrmBkTgt, Main.ActiveMdiChild)
-                       Assert.True(Main.MnuWindowFrmBkTgt.Checked AndAlso Not Main.MnuWindowFrmSrcFile.Checked)
-                       Dim Place As Drawing.Point = MyProject.Forms.FrmBkSrc.Location
-                       MyProject.Forms.FrmBkSrc.Location = New Drawing.Point(5, 5)
-                       Ui.Click(Main.TlbWindowAutoLayout)
-                       Assert.Equal(Place, MyProject.Forms.FrmBkSrc.Location)
-                       MyProject.Forms.FrmSrcFile.Close()
-                       Assert.False(MyProject.Forms.m_FrmSrcFile.IsDisposed)
-                       Assert.Equal(FormWindowState.Minimized, MyProject.Forms.FrmSrcFile.WindowState)
-                   Finally
-                       Ui.CloseMain()
-                   End Try
+                   Ui.Click(Main.MnuWindowFrmBkTgt)
+                   Assert.Same(MyProject.Forms.FrmBkTgt, Main.ActiveMdiChild)
+                   Assert.True(Main.MnuWindowFrmBkTgt.Checked AndAlso Not Main.MnuWindowFrmSrcFile.Checked)
+                   Dim Place As Drawing.Point = MyProject.Forms.FrmBkSrc.Location
+                   MyProject.Forms.FrmBkSrc.Location = New Drawing.Point(5, 5)
+                   Ui.Click(Main.TlbWindowAutoLayout)
+                   Assert.Equal(Place, MyProject.Forms.FrmBkSrc.Location)
+                   MyProject.Forms.FrmSrcFile.Close()
+                   Assert.False(MyProject.Forms.m_FrmSrcFile.IsDisposed)
+                   Assert.Equal(FormWindowState.Minimized, MyProject.Forms.FrmSrcFile.WindowState)
                End Sub)
     End Sub
 
@@ -68,18 +64,14 @@ Public Class OptionsHelpTests
     Public Sub AboutShowsProductVersionCopyrightAndTheUnregisteredState()
         Ui.Run(Sub()
                    Dim Main As MdiMain = Ui.StartMain()
-                   Try
-                       Dim Said As New List(Of String)
-                       Ui.AnswerAlert(1, Said)
-                       Ui.Click(Main.MnuHelpAppAbout)
-                       Dim Program As Reflection.Assembly = GetType(MdiMain).Assembly
-                       Assert.Contains("产品：" & Program.GetCustomAttributes(GetType(Reflection.AssemblyProductAttribute), False).Cast(Of Reflection.AssemblyProductAttribute)().Single().Product, Said(0))
-                       Assert.Contains("版本：" & Program.GetName().Version.ToString(), Said(0))
-                       Assert.Contains("Copyright(C) Xinghe Team", Said(0))
-                       Assert.Contains("未注册，一次提取数据的行数不能超过10行。", Said(0))
-                   Finally
-                       Ui.CloseMain()
-                   End Try
+                   Dim Said As New List(Of String)
+                   Ui.AnswerAlert(1, Said)
+                   Ui.Click(Main.MnuHelpAppAbout)
+                   Dim Program As Reflection.Assembly = GetType(MdiMain).Assembly
+                   Assert.Contains("产品：" & Program.GetCustomAttributes(GetType(Reflection.AssemblyProductAttribute), False).Cast(Of Reflection.AssemblyProductAttribute)().Single().Product, Said(0))
+                   Assert.Contains("版本：" & Program.GetName().Version.ToString(), Said(0))
+                   Assert.Contains("Copyright(C) Xinghe Team", Said(0))
+                   Assert.Contains("未注册，一次提取数据的行数不能超过10行。", Said(0))
                End Sub)
     End Sub
 

@@ -33,29 +33,25 @@ Public Class PositionTests
     Public Sub SetMapsTheActiveCellsCarriesTheTitleAndMovesToTheNextColumn()
         Ui.Run(Sub()
                    Dim Main As MdiMain = StartWithBook("A2=姓名", "B3=张三", "B1=成绩", "B2=90")
-                   Try
-                       Ui.Click(Main.MnuToolTitlePosLeft)
-                       Src.ActiveWorkbook.Worksheets(0).Cells(2, 1).Activate()
-                       Tgt.ActiveWorkbook.Worksheets(0).Cells(1, 2).Activate()
-                       Ui.Click(Main.TlbExecSetPos)
-                       Assert.Equal("3=1,3,2", Pos())
-                       Assert.Equal("姓名", Tgt.ActiveWorkbook.Worksheets(0).Cells(0, 2).Text)
-                       Assert.Equal({1, 3}, {Tgt.ActiveCell.Row, Tgt.ActiveCell.Column})
-                       Assert.Equal(-4142, Src.ActiveWorkbook.Worksheets(0).Cells(2, 1).Interior.ColorIndex)
-                       Assert.Equal(-4142, Tgt.ActiveWorkbook.Worksheets(0).Cells(1, 2).Interior.ColorIndex)
-                       Ui.Click(Main.MnuToolTitlePosTop)
-                       Src.ActiveWorkbook.Worksheets(0).Cells(1, 1).Activate()
-                       Ui.Click(Main.MnuExecSetPos)
-                       Assert.Equal("3=1,3,2;4=1,2,2", Pos())
-                       Assert.Equal("成绩", Tgt.ActiveWorkbook.Worksheets(0).Cells(0, 3).Text)
-                       Ui.Click(Main.MnuToolTitlePosNone)
-                       Tgt.ActiveWorkbook.Worksheets(0).Cells(1, 2).Activate()
-                       Ui.Click(Main.MnuExecSetPos)
-                       Assert.Equal("3=1,2,2;4=1,2,2", Pos())
-                       Assert.Equal("姓名", Tgt.ActiveWorkbook.Worksheets(0).Cells(0, 2).Text)
-                   Finally
-                       Ui.CloseMain()
-                   End Try
+                   Ui.Click(Main.MnuToolTitlePosLeft)
+                   Src.ActiveWorkbook.Worksheets(0).Cells(2, 1).Activate()
+                   Tgt.ActiveWorkbook.Worksheets(0).Cells(1, 2).Activate()
+                   Ui.Click(Main.TlbExecSetPos)
+                   Assert.Equal("3=1,3,2", Pos())
+                   Assert.Equal("姓名", Tgt.ActiveWorkbook.Worksheets(0).Cells(0, 2).Text)
+                   Assert.Equal({1, 3}, {Tgt.ActiveCell.Row, Tgt.ActiveCell.Column})
+                   Assert.Equal(-4142, Src.ActiveWorkbook.Worksheets(0).Cells(2, 1).Interior.ColorIndex)
+                   Assert.Equal(-4142, Tgt.ActiveWorkbook.Worksheets(0).Cells(1, 2).Interior.ColorIndex)
+                   Ui.Click(Main.MnuToolTitlePosTop)
+                   Src.ActiveWorkbook.Worksheets(0).Cells(1, 1).Activate()
+                   Ui.Click(Main.MnuExecSetPos)
+                   Assert.Equal("3=1,3,2;4=1,2,2", Pos())
+                   Assert.Equal("成绩", Tgt.ActiveWorkbook.Worksheets(0).Cells(0, 3).Text)
+                   Ui.Click(Main.MnuToolTitlePosNone)
+                   Tgt.ActiveWorkbook.Worksheets(0).Cells(1, 2).Activate()
+                   Ui.Click(Main.MnuExecSetPos)
+                   Assert.Equal("3=1,2,2;4=1,2,2", Pos())
+                   Assert.Equal("姓名", Tgt.ActiveWorkbook.Worksheets(0).Cells(0, 2).Text)
                End Sub)
     End Sub
 
@@ -63,26 +59,22 @@ Public Class PositionTests
     Public Sub DeleteDropsTheActiveColumnsEntryAndItsTitle()
         Ui.Run(Sub()
                    Dim Main As MdiMain = StartWithBook("B3=张三")
-                   Try
-                       MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0).Cells("ClFilePos").Value = "3=1,3,2;4=1,2,2"
-                       Dim Sheet As IWorksheet = Tgt.ActiveWorkbook.Worksheets(0)
-                       Sheet.Cells(0, 2).Formula = "姓名"
-                       Sheet.Cells(0, 3).Formula = "成绩"
-                       Ui.Click(Main.MnuToolTitlePosLeft)
-                       Sheet.Cells(1, 2).Activate()
-                       Ui.Click(Main.MnuExecDeletePos)
-                       Assert.Equal("4=1,2,2", Pos())
-                       Assert.Equal("", Sheet.Cells(0, 2).Text)
-                       Ui.Click(Main.MnuToolTitlePosNone)
-                       Sheet.Cells(1, 3).Activate()
-                       Ui.Click(Main.TlbExecDeletePos)
-                       Assert.Equal("", Pos())
-                       Assert.Equal("成绩", Sheet.Cells(0, 3).Text)
-                       Main.ExecDeletePos()
-                       Assert.Equal("", Pos())
-                   Finally
-                       Ui.CloseMain()
-                   End Try
+                   MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0).Cells("ClFilePos").Value = "3=1,3,2;4=1,2,2"
+                   Dim Sheet As IWorksheet = Tgt.ActiveWorkbook.Worksheets(0)
+                   Sheet.Cells(0, 2).Formula = "姓名"
+                   Sheet.Cells(0, 3).Formula = "成绩"
+                   Ui.Click(Main.MnuToolTitlePosLeft)
+                   Sheet.Cells(1, 2).Activate()
+                   Ui.Click(Main.MnuExecDeletePos)
+                   Assert.Equal("4=1,2,2", Pos())
+                   Assert.Equal("", Sheet.Cells(0, 2).Text)
+                   Ui.Click(Main.MnuToolTitlePosNone)
+                   Sheet.Cells(1, 3).Activate()
+                   Ui.Click(Main.TlbExecDeletePos)
+                   Assert.Equal("", Pos())
+                   Assert.Equal("成绩", Sheet.Cells(0, 3).Text)
+                   Main.ExecDeletePos()
+                   Assert.Equal("", Pos())
                End Sub)
     End Sub
 
@@ -90,24 +82,20 @@ Public Class PositionTests
     Public Sub ViewShowsTheMappedCellsOrOnlyBeeps()
         Ui.Run(Sub()
                    Dim Main As MdiMain = StartWithBook("B3=张三")
-                   Try
-                       Dim Row As DataGridViewRow = MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0)
-                       Row.Cells("ClFilePos").Value = "3=1,3,2"
-                       Tgt.ActiveWorkbook.Worksheets(0).Cells(5, 2).Activate()
-                       Ui.Click(Main.MnuExecViewPos)
-                       Assert.Equal({2, 1}, {Src.ActiveCell.Row, Src.ActiveCell.Column})
-                       Assert.Equal({1, 2}, {Tgt.ActiveCell.Row, Tgt.ActiveCell.Column})
-                       Assert.Equal(-4142, Src.ActiveCell.Interior.ColorIndex)
-                       Row.Cells("ClFilePos").Value = "3=5,1,1"
-                       Src.ActiveWorkbook.Worksheets(0).Cells(0, 0).Activate()
-                       Ui.Click(Main.TlbExecViewPos)
-                       Assert.Equal({0, 0}, {Src.ActiveCell.Row, Src.ActiveCell.Column})
-                       Row.Cells("ClFilePos").Value = DBNull.Value
-                       Main.ExecViewPos()
-                       Assert.Equal({0, 0}, {Src.ActiveCell.Row, Src.ActiveCell.Column})
-                   Finally
-                       Ui.CloseMain()
-                   End Try
+                   Dim Row As DataGridViewRow = MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0)
+                   Row.Cells("ClFilePos").Value = "3=1,3,2"
+                   Tgt.ActiveWorkbook.Worksheets(0).Cells(5, 2).Activate()
+                   Ui.Click(Main.MnuExecViewPos)
+                   Assert.Equal({2, 1}, {Src.ActiveCell.Row, Src.ActiveCell.Column})
+                   Assert.Equal({1, 2}, {Tgt.ActiveCell.Row, Tgt.ActiveCell.Column})
+                   Assert.Equal(-4142, Src.ActiveCell.Interior.ColorIndex)
+                   Row.Cells("ClFilePos").Value = "3=5,1,1"
+                   Src.ActiveWorkbook.Worksheets(0).Cells(0, 0).Activate()
+                   Ui.Click(Main.TlbExecViewPos)
+                   Assert.Equal({0, 0}, {Src.ActiveCell.Row, Src.ActiveCell.Column})
+                   Row.Cells("ClFilePos").Value = DBNull.Value
+                   Main.ExecViewPos()
+                   Assert.Equal({0, 0}, {Src.ActiveCell.Row, Src.ActiveCell.Column})
                End Sub)
     End Sub
 
@@ -115,23 +103,19 @@ Public Class PositionTests
     Public Sub BackupWritesTheMappingUnderANumberedDefaultName()
         Ui.Run(Sub()
                    Dim Main As MdiMain = StartWithBook("B3=张三")
-                   Try
-                       MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0).Cells("ClFilePos").Value = "3=1,3,2"
-                       Dim Target As String = Path.Combine(Ui.NewFolder(), "backup.pos")
-                       Dim Offered As New List(Of String)
-                       Ui.AnswerFileDialog(Offered, Target)
-                       Ui.Click(Main.MnuExecBackupPos)
-                       Assert.Equal("AlraTixPos1.pos", Offered(0))
-                       Assert.Equal("3=1,3,2", File.ReadAllText(Target))
-                       MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0).Cells("ClFilePos").Value = DBNull.Value
-                       Main.ExecBackupPos()
-                       Ui.AnswerFileDialog(Offered, Target & "2")
-                       MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0).Cells("ClFilePos").Value = "5=1,1,1"
-                       Ui.Click(Main.TlbExecBackupPos)
-                       Assert.Equal("AlraTixPos3.pos", Offered(1))
-                   Finally
-                       Ui.CloseMain()
-                   End Try
+                   MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0).Cells("ClFilePos").Value = "3=1,3,2"
+                   Dim Target As String = Path.Combine(Ui.NewFolder(), "backup.pos")
+                   Dim Offered As New List(Of String)
+                   Ui.AnswerFileDialog(Offered, Target)
+                   Ui.Click(Main.MnuExecBackupPos)
+                   Assert.Equal("AlraTixPos1.pos", Offered(0))
+                   Assert.Equal("3=1,3,2", File.ReadAllText(Target))
+                   MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0).Cells("ClFilePos").Value = DBNull.Value
+                   Main.ExecBackupPos()
+                   Ui.AnswerFileDialog(Offered, Target & "2")
+                   MyProject.Forms.FrmSrcFile.GrdSrcFile.Rows(0).Cells("ClFilePos").Value = "5=1,1,1"
+                   Ui.Click(Main.TlbExecBackupPos)
+                   Assert.Equal("AlraTixPos3.pos", Offered(1))
                End Sub)
     End Sub
 
@@ -143,27 +127,23 @@ Public Class PositionTests
                    Dim PosFile As String = Path.Combine(Dir, "m.pos")
                    File.WriteAllText(PosFile, "2=1,1,1")
                    Dim Main As MdiMain = Ui.StartMain()
-                   Try
-                       SourceListTests.AddFiles(Main, Names)
-                       SourceListTests.SelectRows(1)
-                       Main.SetStatus()
-                       Dim All As Func(Of String()) = Function() Enumerable.Range(0, 3).Select(Function(R) SourceListTests.Cell(R, "ClFilePos")).ToArray()
-                       Ui.AnswerFileDialog(PosFile)
-                       Ui.AnswerAlert(2)
-                       Ui.Click(Main.MnuExecRestorePos)
-                       Assert.Equal({"", "2=1,1,1", ""}, All())
-                       File.WriteAllText(PosFile, "4=1,2,2")
-                       Ui.AnswerFileDialog(PosFile)
-                       Ui.AnswerAlert(3)
-                       Ui.Click(Main.TlbExecRestorePos)
-                       Assert.Equal({"", "2=1,1,1", ""}, All())
-                       Ui.AnswerFileDialog(PosFile)
-                       Ui.AnswerAlert(1)
-                       Ui.Click(Main.MnuExecRestorePos)
-                       Assert.Equal({"4=1,2,2", "4=1,2,2", "4=1,2,2"}, All())
-                   Finally
-                       Ui.CloseMain()
-                   End Try
+                   SourceListTests.AddFiles(Main, Names)
+                   SourceListTests.SelectRows(1)
+                   Main.SetStatus()
+                   Dim All As Func(Of String()) = Function() Enumerable.Range(0, 3).Select(Function(R) SourceListTests.Cell(R, "ClFilePos")).ToArray()
+                   Ui.AnswerFileDialog(PosFile)
+                   Ui.AnswerAlert(2)
+                   Ui.Click(Main.MnuExecRestorePos)
+                   Assert.Equal({"", "2=1,1,1", ""}, All())
+                   File.WriteAllText(PosFile, "4=1,2,2")
+                   Ui.AnswerFileDialog(PosFile)
+                   Ui.AnswerAlert(3)
+                   Ui.Click(Main.TlbExecRestorePos)
+                   Assert.Equal({"", "2=1,1,1", ""}, All())
+                   Ui.AnswerFileDialog(PosFile)
+                   Ui.AnswerAlert(1)
+                   Ui.Click(Main.MnuExecRestorePos)
+                   Assert.Equal({"4=1,2,2", "4=1,2,2", "4=1,2,2"}, All())
                End Sub)
     End Sub
 

@@ -21,7 +21,7 @@ Friend Module Ui
     Sub Main()
     End Sub
 
-    ''' <summary>Runs Work on the UI thread; what it throws is thrown here.</summary>
+    ''' <summary>Runs Work on the UI thread, then closes the main window if Work started it; what it throws is thrown here.</summary>
     Sub Run(ByVal Work As Action)
         If Invoker Is Nothing Then
             If Reflection.Assembly.GetEntryAssembly() Is Nothing Then AppDomain.CurrentDomain.ExecuteAssembly(GetType(Ui).Assembly.Location)
@@ -49,6 +49,7 @@ Friend Module Ui
                                Failure = Ex
                            Finally
                                Answers.Clear()
+                               CloseMain()
                            End Try
                        End Sub)
         If Failure Is Nothing Then Failure = LoopFailure
