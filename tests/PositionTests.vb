@@ -32,7 +32,8 @@ Public Class PositionTests
     <Fact>
     Public Sub SetMapsTheActiveCellsCarriesTheTitleAndMovesToTheNextColumn()
         Ui.Run(Sub()
-                   Dim Main As MdiMain = StartWithBook("A2=姓名", "B3=张三", "B1=成绩", "B2=90")
+                   Dim Main As MdiMain = Ui.StartMain()
+                   SourceListTests.AddFiles(Main, Ui.XlwtBook())
                    Ui.Click(Main.MnuToolTitlePosLeft)
                    Src.ActiveWorkbook.Worksheets(0).Cells(2, 1).Activate()
                    Tgt.ActiveWorkbook.Worksheets(0).Cells(1, 2).Activate()

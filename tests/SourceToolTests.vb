@@ -90,17 +90,18 @@ Public Class SourceToolTests
     Public Sub MergedAreasFollowTheShiftedRowsAndColumns()
         Ui.Run(Sub()
                    Dim Main As MdiMain = Ui.StartMain()
-                   Dim Book As IWorkbook = Factory.GetWorkbook()
+                   Dim Book As IWorkbook = Factory.GetWorkbook(Ui.XlwtBook())
                    Dim Ws As IWorksheet = Book.Worksheets(0)
                    Dim Area As Func(Of Integer, Integer, String) = Function(R, C)
                                                                        Dim A As IRange = Ws.Cells(R, C).EntireMergeArea
                                                                        Return A.Row & "," & A.Column & ":" & A.RowCount & "x" & A.ColumnCount
                                                                    End Function
                    Ws.Cells(2, 1, 4, 2).MergeCells = True
+                   Ws.Cells(7, 0, 8, 2).MergeCells = True
                    Main.BkInsertRow(Ws, Ws.Cells(2, 0))
-                   Assert.Equal("3,1:3x2", Area(3, 1))
+                   Assert.Equal({"3,1:3x2", "8,0:2x3"}, {Area(3, 1), Area(8, 0)})
                    Main.BkDeleteRow(Ws, Ws.Cells(3, 0))
-                   Assert.Equal("3,1:2x2", Area(3, 1))
+                   Assert.Equal({"3,1:2x2", "7,0:2x3"}, {Area(3, 1), Area(7, 0)})
                    Main.BkDeleteRow(Ws, Ws.Cells(3, 0))
                    Assert.False(Ws.Cells(3, 1).MergeCells)
                    Ws.Cells(9, 1).Formula = "m"

@@ -160,6 +160,16 @@ Friend Module Ui
         Return Folder
     End Function
 
+    ''' <summary>
+    ''' A copy of xlwt-book.xls, written by python3-xlwt (no COUNTRY record, no sheet SELECTION
+    ''' record): A2:A3 merged, A2=姓名, B1=成绩, B2=90, B3=张三.
+    ''' </summary>
+    Function XlwtBook() As String
+        Dim Copy As String = Path.Combine(NewFolder(), "xlwt.xls")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "xlwt-book.xls"), Copy)
+        Return Copy
+    End Function
+
     ''' <summary>Writes an .xls, one array of "B3=value" entries per sheet; numeric text is stored as a number, "'85" as text.</summary>
     Function MakeBook(ByVal FileName As String, ByVal ParamArray Sheets As String()()) As String
         Dim Book As New NPOI.HSSF.UserModel.HSSFWorkbook()

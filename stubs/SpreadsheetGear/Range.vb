@@ -323,7 +323,9 @@ Namespace SpreadsheetGear
         ''' <summary>Inserts whole rows (or whole columns); the cells below (or right) move.</summary>
         Public Sub Insert(ByVal Shift As InsertShiftDirection) Implements IRange.Insert
             If ColumnCount = SpreadsheetGear.Worksheet.MaxColumn + 1 Then
+                Dim Below As List(Of CellRangeAddress) = TakeMergesFrom(First.R1)
                 If First.R1 <= NpoiSheet.LastRowNum Then NpoiSheet.ShiftRows(First.R1, NpoiSheet.LastRowNum, RowCount, True, False)
+                PutMerges(Below, RowCount)
             Else
                 ShiftColumns(First.C1, ColumnCount)
             End If
@@ -333,11 +335,13 @@ Namespace SpreadsheetGear
         ''' <summary>Deletes whole rows (or whole columns); the cells below (or right) move up (or left).</summary>
         Public Sub Delete(ByVal Shift As DeleteShiftDirection) Implements IRange.Delete
             If ColumnCount = SpreadsheetGear.Worksheet.MaxColumn + 1 Then
+                Dim Below As List(Of CellRangeAddress) = TakeMergesFrom(First.R2 + 1)
                 For R As Integer = First.R1 To First.R2
                     Dim Gone As IRow = NpoiSheet.GetRow(R)
                     If Gone IsNot Nothing Then NpoiSheet.RemoveRow(Gone)
                 Next
                 If First.R2 < NpoiSheet.LastRowNum Then NpoiSheet.ShiftRows(First.R2 + 1, NpoiSheet.LastRowNum, -RowCount, True, False)
+                PutMerges(Below, -RowCount)
             Else
                 For C As Integer = First.C1 To First.C2
                     For Each R As IRow In NpoiSheet
@@ -348,6 +352,27 @@ Namespace SpreadsheetGear
                 ShiftColumns(First.C2 + 1, -ColumnCount)
             End If
             Sheet.Book.CellsChanged()
+        End Sub
+
+        ''' <summary>Takes out the merged areas that start at row From or below (NPOI's row shift drops them).</summary>
+        Private Function TakeMergesFrom(ByVal From As Integer) As List(Of CellRangeAddress)
+            Dim Taken As New List(Of CellRangeAddress)
+            For I As Integer = NpoiSheet.NumMergedRegions - 1 To 0 Step -1
+                If NpoiSheet.GetMergedRegion(I).FirstRow >= From Then
+                    Taken.Add(NpoiSheet.GetMergedRegion(I))
+                    NpoiSheet.RemoveMergedRegion(I)
+                End If
+            Next
+            Return Taken
+        End Function
+
+        ''' <summary>Merges the areas again N rows further down (up for a negative N), as far as the sheet goes.</summary>
+        Private Sub PutMerges(ByVal Areas As List(Of CellRangeAddress), ByVal N As Integer)
+            For Each Region As CellRangeAddress In Areas
+                If Region.LastRow + N <= SpreadsheetGear.Worksheet.MaxRow Then
+                    NpoiSheet.AddMergedRegion(New CellRangeAddress(Region.FirstRow + N, Region.LastRow + N, Region.FirstColumn, Region.LastColumn))
+                End If
+            Next
         End Sub
 
         ''' <summary>Moves the cells, widths and merges of columns From and right by N columns.</summary>
