@@ -464,9 +464,13 @@ Partial Public Class MdiMain
                 Call ClsMain.p0VBBeep("")
             Case K = 1
                 ' The selected row is deleted from the bound view, and so from the table (the grid's
-                ' own row removal leaves the table as it was under Mono). The numbers are then
-                ' rewritten through the grid cells to close the gap.
-                DvSrcFile(FrmSrcFile.GrdSrcFile.SelectedRows(0).Index).Delete()
+                ' own row removal leaves the table as it was under Mono). The current cell is let go
+                ' first: under Mono the grid moves it to the next row before it drops the deleted
+                ' one, so that row's index still points one row further into the view. The numbers
+                ' are then rewritten through the grid cells to close the gap.
+                J = FrmSrcFile.GrdSrcFile.SelectedRows(0).Index
+                FrmSrcFile.GrdSrcFile.CurrentCell = Nothing
+                DvSrcFile(J).Delete()
                 FrmSrcFile.GrdSrcFile.Refresh()
 
                 ' Nothing may be selected after the removal. The last row is then selected so
