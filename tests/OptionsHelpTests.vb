@@ -76,26 +76,36 @@ Public Class OptionsHelpTests
     End Sub
 
     <Fact>
-    Public Sub UsageOpensTheReadMeWithTheProgramAssociatedWithDoc()
+    Public Sub UsageOpensTheReadMeWithTheProgramAssociatedWithDocAgainOnceItHasExited()
         Ui.Run(Sub()
                    Dim Dir As String = Ui.NewFolder()
                    Dim Record As String = Path.Combine(Dir, "opened.txt")
                    Dim Opener As String = Path.Combine(Dir, "opener.sh")
-                   File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" > '" & Record & "'" & vbLf)
+                   File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$$ $1"" >> '" & Record & "'" & vbLf)
                    Process.Start("chmod", "+x " & Opener).WaitForExit()
                    Dim Classes As Microsoft.Win32.RegistryKey = My.Computer.Registry.ClassesRoot
                    Classes.CreateSubKey(".doc").SetValue("", "AlraTixTest.Doc")
                    Classes.CreateSubKey("AlraTixTest.Doc\Shell\Open\Command").SetValue("", """" & Opener & """ ""%1""")
                    Dim Main As MdiMain = Ui.StartMain()
                    Try
-                       Ui.Click(Main.MnuHelpAppUsage)
-                       Dim Waited As Integer = 0
-                       While Not File.Exists(Record) AndAlso Waited < 50
-                           Threading.Thread.Sleep(100)
-                           Waited += 1
-                       End While
-                       Assert.Equal(ClsMain.p0GetAppPath() & "AlraTixReadMe.doc", File.ReadAllText(Record).Trim())
-                       Assert.True(File.Exists(File.ReadAllText(Record).Trim()))
+                       For Time As Integer = 1 To 2
+                           Ui.Click(Main.MnuHelpAppUsage)
+                           Dim Waited As Integer = 0
+                           While (Not File.Exists(Record) OrElse File.ReadAllLines(Record).Length < Time) AndAlso Waited < 50
+                               Threading.Thread.Sleep(100)
+                               Waited += 1
+                           End While
+                           Assert.Equal(Time, File.ReadAllLines(Record).Length)
+                           Dim Opened As String() = File.ReadAllLines(Record)(Time - 1).Split(New Char() {" "c}, 2)
+                           Assert.Equal(ClsMain.p0GetAppPath() & "AlraTixReadMe.doc", Opened(1))
+                           Assert.True(File.Exists(Opened(1)))
+                           ' The recorder ends right after it writes (asking Mono about it would change what it then answers).
+                           Waited = 0
+                           While Directory.Exists("/proc/" & Opened(0)) AndAlso Waited < 20
+                               Threading.Thread.Sleep(100)
+                               Waited += 1
+                           End While
+                       Next
                    Finally
                        Ui.CloseMain()
                        Classes.DeleteSubKeyTree("AlraTixTest.Doc")
