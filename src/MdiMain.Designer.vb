@@ -132,7 +132,7 @@ Partial Class MdiMain
         Me.TlbsMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TlbExecAddSrcFile, Me.TlbExecRemoveSrcFile, Me.TlbSep01, Me.TlbExecSetPos, Me.TlbExecDeletePos, Me.TlbExecViewPos, Me.TlbExecBackupPos, Me.TlbExecRestorePos, Me.TlbSep02, Me.TlbExecDoExtract, Me.TlbExecDoExport, Me.TlbSep03, Me.TlbSep04, Me.TlbEditCopy, Me.TlbEditPaste, Me.TlbEditClear, Me.TlbSep05, Me.TlbSep06, Me.TlbToolBkFormat, Me.TlbToolTitlePos, Me.TlbToolTgtExpSheets, Me.ToolStripSeparator2, Me.TlbToolBkSrcAutoRC, Me.TlbSep07, Me.TlbToolFreeze, Me.TlbToolUnFreeze, Me.TlbSep11, Me.TlbToolBkSrcInsertRow, Me.TlbToolBkSrcInsertCol, Me.TlbToolBkSrcDeleteRow, Me.TlbToolBkSrcDeleteCol, Me.TlbToolBkSrcCancel, Me.TlbToolBkSrcSave, Me.TlbSep22, Me.TlbToolBkTgtCVal, Me.TlbToolBkTgtStat, Me.TlbSep24, Me.TlbSep23, Me.TlbWindowAutoLayout, Me.TlbSep08, Me.TlbSep09, Me.TlbHelpAppAbout, Me.TlbHelpAppUsage})
         Me.TlbsMain.Location = New System.Drawing.Point(0, 24)
         Me.TlbsMain.Name = "TlbsMain"
-        Me.TlbsMain.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.TlbsMain.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
         Me.TlbsMain.Size = New System.Drawing.Size(592, 27)
         Me.TlbsMain.TabIndex = 15
         '
@@ -508,7 +508,7 @@ Partial Class MdiMain
         Me.MnusMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PadExec, Me.PadEdit, Me.MnuTool, Me.PadView, Me.PadWindow, Me.PadHelp})
         Me.MnusMain.Location = New System.Drawing.Point(0, 0)
         Me.MnusMain.Name = "MnusMain"
-        Me.MnusMain.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.MnusMain.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
         Me.MnusMain.Size = New System.Drawing.Size(592, 24)
         Me.MnusMain.TabIndex = 14
         '

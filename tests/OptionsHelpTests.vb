@@ -23,6 +23,31 @@ Public Class OptionsHelpTests
     End Sub
 
     <Fact>
+    Public Sub CheckedMenuAndToolbarItemsShowTheirCheckMark()
+        Ui.Run(Sub()
+                   Dim Main As MdiMain = Ui.StartMain()
+                   For Each Menu As ToolStripDropDownItem In {Main.MnuToolBkFormat, Main.TlbToolBkFormat}
+                       If Menu.OwnerItem IsNot Nothing Then CType(Menu.OwnerItem, ToolStripDropDownItem).ShowDropDown()
+                       Menu.ShowDropDown()
+                       Application.DoEvents()
+                       Dim Shown As New Drawing.Bitmap(Menu.DropDown.Width, Menu.DropDown.Height)
+                       Menu.DropDown.DrawToBitmap(Shown, New Drawing.Rectangle(Drawing.Point.Empty, Menu.DropDown.Size))
+                       For Each Item As ToolStripMenuItem In Menu.DropDownItems
+                           Dim Dark As Integer = 0
+                           For X As Integer = Item.Bounds.Left To Item.Bounds.Left + 20
+                               For Y As Integer = Item.Bounds.Top To Item.Bounds.Bottom - 1
+                                   If Shown.GetPixel(X, Y).GetBrightness() < 0.4 Then Dark += 1
+                               Next
+                           Next
+                           Assert.True(Item.Checked = (Dark > 0), Item.Name & If(Item.Checked, " shows no check", " shows a check"))
+                       Next
+                       Menu.HideDropDown()
+                       If Menu.OwnerItem IsNot Nothing Then CType(Menu.OwnerItem, ToolStripDropDownItem).HideDropDown()
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ToolbarAndStatusBarHideLayOutAgainAndStayHidden()
         Ui.Run(Sub()
                    Dim Main As MdiMain = Ui.StartMain()
