@@ -1,5 +1,5 @@
 #!/bin/sh
-# Stand-in for Windows' file associations. The program opens AlraTixReadMe.doc (Help -> 使用帮助)
+# Stand-in for Windows' file associations. The program opens AlraTixReadMe.doc (帮助 -> 如何使用)
 # and each exported .xls with the program that the registry associates with the file's extension;
 # under Mono that registry lives in /etc/mono/registry. This writes the entries for .doc and .xls
 # there (class name, then Shell\Open\Command), pointing at a Debian program that opens them:
