@@ -120,8 +120,9 @@ Public Class OptionsHelpTests
                                Threading.Thread.Sleep(100)
                                Waited += 1
                            End While
-                           Assert.Equal(Time, File.ReadAllLines(Record).Length)
-                           Dim Opened As String() = File.ReadAllLines(Record)(Time - 1).Split(New Char() {" "c}, 2)
+                           Dim Lines As String() = File.ReadAllLines(Record)
+                           Assert.Equal(Time, Lines.Length)
+                           Dim Opened As String() = Lines(Time - 1).Split(New Char() {" "c}, 2)
                            Assert.Equal(ClsMain.p0GetAppPath() & "AlraTixReadMe.doc", Opened(1))
                            Assert.True(File.Exists(Opened(1)))
                            ' The recorder ends right after it writes (asking Mono about it would change what it then answers).
