@@ -163,9 +163,10 @@ Public Class ClsMain
 		sValue = Trim(sValue)
 		If sValue = "" Then bg = False
 		If bg = True Then
-			' A quoted command such as "app.exe" "%1" splits on quotes, so item 2 is the text
-			' inside the first pair. An unquoted command takes the text before the first space.
-			If InStr(sValue, """", vbBinaryCompare) > 0 Then
+			' A command that starts with a quote, such as "app.exe" "%1", splits on quotes, so item
+			' 2 is the text inside the first pair. Any other command, such as app.exe "%1", takes
+			' the text before the first space.
+			If InStr(sValue, """", vbBinaryCompare) = 1 Then
 				sDefRel = p0GetItemStrVal(sValue, 2, """")
 			Else
 				sDefRel = p0GetItemStrVal(sValue, 1, " ")

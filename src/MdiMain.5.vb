@@ -122,7 +122,7 @@ Partial Public Class MdiMain
 		FrmBkSrc.BkMain.GetLock()
 		FrmBkTgt.BkMain.GetLock()
 		
-		If p0BkPosIsValid(T, FrmBkSrc.BkMain.ActiveWorkbook) And p0BkPosIsValid(T, FrmBkSrc.BkMain.ActiveWorkbook) Then
+		If p0BkPosIsValid(S, FrmBkSrc.BkMain.ActiveWorkbook) And p0BkPosIsValid(T, FrmBkTgt.BkMain.ActiveWorkbook) Then
 			
 			With FrmBkSrc.BkMain.ActiveWorkbook
 				.Worksheets(S.W - 1).WindowInfo.FreezePanes = False
@@ -324,9 +324,12 @@ Partial Public Class MdiMain
 				Exit Sub
 			End If
 			FrmBkTgt.BkMain.GetLock()
-			' Excel8 writes the .xls format offered in the dialog filter.
-			FrmBkTgt.BkMain.ActiveWorkbook.SaveAs(.FileName, FileFormat.Excel8)
-			FrmBkTgt.BkMain.ReleaseLock()
+			Try
+				' Excel8 writes the .xls format offered in the dialog filter.
+				FrmBkTgt.BkMain.ActiveWorkbook.SaveAs(.FileName, FileFormat.Excel8)
+			Finally
+				FrmBkTgt.BkMain.ReleaseLock()
+			End Try
 			Select Case MnuToolTgtExpSheetsDataOnly.Checked
 				Case True
 					' Data-only export reopens the saved file, deletes the sheet at index 1 and
@@ -400,12 +403,12 @@ Partial Public Class MdiMain
 		With FrmBkTgt.BkMain
 			.GetLock()
 			With FrmBkTgt.BkMain.ActiveWorkbook.ActiveWorksheet
-				' Clears from zero-based row StartRow-1 down to the used-range row count. With
+				' Clears from zero-based row StartRow-1 down to one past the last used row. With
 				' StartRow 2 this is sheet rows 2 and on, so the title row stays. With StartRow 1
 				' the title row is cleared too.
 				.Cells(StartRow - 1, 0, _
-				   CInt(IIf(.UsedRange.Rows.Count >= StartRow - 1, .UsedRange.Rows.Count, StartRow - 1)), _
-				   CInt(IIf(.UsedRange.Columns.Count >= 0, .UsedRange.Columns.Count, 0))) _
+				   CInt(IIf(.UsedRange.Row + .UsedRange.Rows.Count >= StartRow - 1, .UsedRange.Row + .UsedRange.Rows.Count, StartRow - 1)), _
+				   CInt(IIf(.UsedRange.Columns.Count >= 0, .UsedRange.Column + .UsedRange.Columns.Count, 0))) _
 				 .ClearContents()
 			End With
 			.ReleaseLock()
@@ -617,6 +620,7 @@ Partial Public Class MdiMain
 			
 		End If
 		
+		If WbSrc IsNot Nothing Then WbSrc.Close()
 		Return MsgStr
 		
 	End Function

@@ -45,10 +45,13 @@ Partial Public Class MdiMain
                 DrSrcFile = Me.DvSrcFile(FrmSrcFile.GrdSrcFile.SelectedRows(0).Index).Row
                 With FrmBkSrc.BkMain
                     .GetLock()
-                    ' Writes the whole active workbook over the listed path in Excel8 (Excel
-                    ' 97-2003) format, whatever format the file had before.
-                    .ActiveWorkbook.SaveAs(DrSrcFile.Item("FileName") & "", SpreadsheetGear.FileFormat.Excel8)
-                    .ReleaseLock()
+                    Try
+                        ' Writes the whole active workbook over the listed path in Excel8 (Excel
+                        ' 97-2003) format, whatever format the file had before.
+                        .ActiveWorkbook.SaveAs(DrSrcFile.Item("FileName") & "", SpreadsheetGear.FileFormat.Excel8)
+                    Finally
+                        .ReleaseLock()
+                    End Try
                 End With
                 TxtMsgDo = "『{FileName}』保存完毕！"
                 TxtMsgDo = TxtMsgDo.Replace("{FileName}", DrSrcFile.Item("FileName") & "")
@@ -80,9 +83,9 @@ Partial Public Class MdiMain
         DtTmpRange.Columns.Add("C2", GetType(Integer))
 
         RngTmpEntire = Ws.Cells(TRowN - 1, TColN - 1).EntireRow
-        ' The loop runs one past the used-range width, and the If keeps IX inside the row. IX is
+        ' The loop runs one past the last used column, and the If keeps IX inside the row. IX is
         ' an offset from column A.
-        For IX = 0 To Ws.UsedRange.Columns.Count
+        For IX = 0 To Ws.UsedRange.Column + Ws.UsedRange.Columns.Count
             If IX <= (RngTmpEntire.Columns.Count - 1) Then
                 ' Unmerging each area as soon as it is recorded makes later cells of the same area
                 ' report no merge, so each area is stored only once.
@@ -140,7 +143,7 @@ Partial Public Class MdiMain
         Dim RngTmp As SpreadsheetGear.IRange = Nothing
         Dim DrTmpRange As DataRow = Nothing '定位区
         Dim DtTmpRange As DataTable = Nothing 'R1、C1、R2、C2分别是定位区行列起止号
-        Dim DtTmpRange1 As DataTable = Nothing '为R2 > R1创建的另一版本（包含定位区）
+        Dim DtTmpRange1 As DataTable = Nothing '为仍多于一个单元格的定位区创建的另一版本（包含定位区）
         Dim DvTmpRange As DataView = Nothing
         Dim IX As Integer = 0
         Dim R1 As Integer = 0 '开始行号
@@ -158,7 +161,7 @@ Partial Public Class MdiMain
         DtTmpRange.Columns.Add("C2", GetType(Integer))
 
         RngTmpEntire = Ws.Cells(TRowN - 1, TColN - 1).EntireRow
-        For IX = 0 To Ws.UsedRange.Columns.Count
+        For IX = 0 To Ws.UsedRange.Column + Ws.UsedRange.Columns.Count
             If IX <= (RngTmpEntire.Columns.Count - 1) Then
                 RngTmp = RngTmpEntire.Cells(0, IX).EntireMergeArea
                 If RngTmp.MergeCells = True Then
@@ -184,9 +187,9 @@ Partial Public Class MdiMain
         Next IX
 
         DvTmpRange = New DataView(DtTmpRange)
-        ' Only areas still more than one row tall are merged again. An area whose rows were all
-        ' deleted ends with R2 < R1 and is dropped here, and so is one left a single row tall.
-        DvTmpRange.RowFilter = "R2 > R1"
+        ' Only areas still more than one cell are merged again. An area whose rows were all
+        ' deleted ends with R2 < R1 and is dropped here, and so is one left a single cell.
+        DvTmpRange.RowFilter = "R2 > R1 OR (R2 = R1 AND C2 > C1)"
         ' ToTable returns a separate table, so the source table and view can be disposed before
         ' the rebuild loop.
         DtTmpRange1 = DvTmpRange.ToTable()
@@ -234,9 +237,9 @@ Partial Public Class MdiMain
         DtTmpRange.Columns.Add("C2", GetType(Integer))
 
         RngTmpEntire = Ws.Cells(TRowN - 1, TColN - 1).EntireColumn
-        ' One past the used-range height, kept inside the column by the If below. IX is an offset
+        ' One past the last used row, kept inside the column by the If below. IX is an offset
         ' from row 1.
-        For IX = 0 To Ws.UsedRange.Rows.Count
+        For IX = 0 To Ws.UsedRange.Row + Ws.UsedRange.Rows.Count
             If IX <= (RngTmpEntire.Rows.Count - 1) Then
                 RngTmp = RngTmpEntire.Cells(IX, 0).EntireMergeArea
                 If RngTmp.MergeCells = True Then
@@ -286,7 +289,7 @@ Partial Public Class MdiMain
         Dim RngTmp As SpreadsheetGear.IRange = Nothing
         Dim DrTmpRange As DataRow = Nothing '定位区
         Dim DtTmpRange As DataTable = Nothing 'R1、C1、R2、C2分别是定位区行列起止号
-        Dim DtTmpRange1 As DataTable = Nothing '为C2 > C1创建的另一版本（包含定位区）
+        Dim DtTmpRange1 As DataTable = Nothing '为仍多于一个单元格的定位区创建的另一版本（包含定位区）
         Dim DvTmpRange As DataView = Nothing
         Dim IX As Integer = 0
         Dim R1 As Integer = 0 '开始行号
@@ -304,7 +307,7 @@ Partial Public Class MdiMain
         DtTmpRange.Columns.Add("C2", GetType(Integer))
 
         RngTmpEntire = Ws.Cells(TRowN - 1, TColN - 1).EntireColumn
-        For IX = 0 To Ws.UsedRange.Rows.Count
+        For IX = 0 To Ws.UsedRange.Row + Ws.UsedRange.Rows.Count
             If IX <= (RngTmpEntire.Rows.Count - 1) Then
                 RngTmp = RngTmpEntire.Cells(IX, 0).EntireMergeArea
                 If RngTmp.MergeCells = True Then
@@ -329,8 +332,8 @@ Partial Public Class MdiMain
         Next IX
 
         DvTmpRange = New DataView(DtTmpRange)
-        ' Only areas still more than one column wide are merged again.
-        DvTmpRange.RowFilter = "C2 > C1"
+        ' Only areas still more than one cell are merged again.
+        DvTmpRange.RowFilter = "C2 > C1 OR (C2 = C1 AND R2 > R1)"
         DtTmpRange1 = DvTmpRange.ToTable()
 
         DtTmpRange.Dispose()

@@ -293,11 +293,11 @@ Partial Public Class MdiMain
 
             BkArea = .RangeSelection
             BkRange = BkArea.Worksheet.UsedRange
-            ' These counts cap the loops below and are counted from each area's first cell. A
-            ' whole-column selection on a sheet with 20 used rows therefore stops after 20 rows
+            ' These are the last used row and column of the sheet, and they cap the loops below. A
+            ' whole-column selection on a sheet whose last used row is 20 therefore stops at row 20
             ' instead of walking every row of the sheet.
-            XRs = BkRange.Rows.Count - 1
-            XCs = BkRange.Columns.Count - 1
+            XRs = BkRange.Row + BkRange.Rows.Count - 1
+            XCs = BkRange.Column + BkRange.Columns.Count - 1
 
             ' For　开始，
             For XA = 0 To BkArea.AreaCount - 1
@@ -309,16 +309,18 @@ Partial Public Class MdiMain
 
                         BkVal = BkRange.Cells(XR, XC).Value
                         '如果单元格是文本或者数字，并且能被计算，则替换为计算值。
-                        BkRange.Cells(XR, XC).NumberFormat = ""
+                        ' Only the text format is cleared, so that numeric text can become a number.
+                        ' Date, percent and currency formats stay.
+                        If BkRange.Cells(XR, XC).NumberFormat = "@" Then BkRange.Cells(XR, XC).NumberFormat = ""
                         '20130112测试，文本数字也能被计算！
                         If IsNumeric(BkVal) Then
                             ' Writing the text through Formula makes it parse like typed input, so
                             ' numeric text becomes a number value.
                             BkRange.Cells(XR, XC).Formula = BkVal
                         End If
-                        If XC >= XCs Then Exit For
+                        If BkRange.Column + XC >= XCs Then Exit For
                     Next
-                    If XR >= XRs Then Exit For
+                    If BkRange.Row + XR >= XRs Then Exit For
                 Next
 
                 'For 结束
@@ -528,8 +530,8 @@ Partial Public Class MdiMain
             .GetLock()
             BkArea = .RangeSelection
             BkRange = BkArea.Worksheet.UsedRange
-            XRs = BkRange.Rows.Count - 1
-            XCs = BkRange.Columns.Count - 1
+            XRs = BkRange.Row + BkRange.Rows.Count - 1
+            XCs = BkRange.Column + BkRange.Columns.Count - 1
 
             '*******取得数据到DataTable基础数据表中********************************
             ' For　开始，
@@ -547,9 +549,9 @@ Partial Public Class MdiMain
                             Dt3.Rows.Add(Dr3)
                             Dr3 = Nothing
                         End If
-                        If XC >= XCs Then Exit For
+                        If BkRange.Column + XC >= XCs Then Exit For
                     Next
-                    If XR >= XRs Then Exit For
+                    If BkRange.Row + XR >= XRs Then Exit For
                 Next
 
                 'For 结束

@@ -204,6 +204,7 @@ Friend Class TFATDlgAlert
                 o = o + TbpMain.RowStyles(0).Height
                 o = o + TbpMain.RowStyles(2).Height
                 o = o + TbpMain.RowStyles(3).Height
+                o = o + Me.Height - Me.ClientSize.Height
 
                 Me.Height = IIf(o >= n, n, o)
         End Select

@@ -214,6 +214,7 @@ Friend Class TFATDlgInput
                 VHeight1 = CInt(VHeight1 + TbpMain.RowStyles.Item(3).Height)
                 VHeight1 = CInt(VHeight1 + TbpMain.RowStyles.Item(4).Height)
                 VHeight1 = CInt(VHeight1 + TbpMain.RowStyles.Item(5).Height)
+                VHeight1 = VHeight1 + Me.Height - Me.ClientSize.Height
                 Me.Height = CInt(IIf(VHeight1 >= VMaxWorkAreaHeight, VMaxWorkAreaHeight, VHeight1))
         End Select
 

@@ -113,7 +113,9 @@ Public Class OptionsHelpTests
                    Classes.CreateSubKey("AlraTixTest.Doc\Shell\Open\Command").SetValue("", """" & Opener & """ ""%1""")
                    Dim Main As MdiMain = Ui.StartMain()
                    Try
-                       For Time As Integer = 1 To 2
+                       For Time As Integer = 1 To 3
+                           ' The third time the command names the program without quotes.
+                           If Time = 3 Then Classes.CreateSubKey("AlraTixTest.Doc\Shell\Open\Command").SetValue("", Opener & " ""%1""")
                            Ui.Click(Main.MnuHelpAppUsage)
                            Dim Waited As Integer = 0
                            While (Not File.Exists(Record) OrElse File.ReadAllLines(Record).Length < Time) AndAlso Waited < 50

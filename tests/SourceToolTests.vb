@@ -103,7 +103,7 @@ Public Class SourceToolTests
                    Main.BkDeleteRow(Ws, Ws.Cells(3, 0))
                    Assert.Equal({"3,1:2x2", "7,0:2x3"}, {Area(3, 1), Area(7, 0)})
                    Main.BkDeleteRow(Ws, Ws.Cells(3, 0))
-                   Assert.False(Ws.Cells(3, 1).MergeCells)
+                   Assert.Equal("3,1:1x2", Area(3, 1))
                    Ws.Cells(9, 1).Formula = "m"
                    Ws.Cells(9, 1, 9, 3).MergeCells = True
                    Main.BkInsertCol(Ws, Ws.Cells(0, 2))
@@ -115,6 +115,9 @@ Public Class SourceToolTests
                    Main.BkDeleteCol(Ws, Ws.Cells(0, 3))
                    Main.BkDeleteCol(Ws, Ws.Cells(0, 3))
                    Assert.False(Ws.Cells(9, 2).MergeCells)
+                   Ws.Cells(4, 6, 6, 7).MergeCells = True
+                   Main.BkDeleteCol(Ws, Ws.Cells(0, 7))
+                   Assert.Equal("4,6:3x1", Area(4, 6))
                End Sub)
     End Sub
 
