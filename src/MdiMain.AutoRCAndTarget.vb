@@ -4,9 +4,6 @@ Option Explicit On
 Imports System
 Imports System.Data
 Imports SpreadsheetGear
-Imports System.Management
-Imports Microsoft.Win32
-Imports System.Security.Cryptography
 
 Partial Public Class MdiMain
     Inherits System.Windows.Forms.Form

@@ -4,7 +4,6 @@ Option Explicit On
 Imports SpreadsheetGear
 Imports SpreadsheetGear.Windows.Forms
 Imports System.IO
-Imports System.Data.OleDb
 
 Partial Public Class MdiMain
 	Inherits System.Windows.Forms.Form

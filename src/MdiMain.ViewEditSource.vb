@@ -1,10 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports VB = Microsoft.VisualBasic
 Imports System
-Imports Microsoft.Win32
-Imports System.Management
 Imports SpreadsheetGear
 
 

@@ -2,12 +2,8 @@ Option Strict On
 Option Explicit On
 
 Imports System.Data
-Imports System.Data.OleDb
 
 Imports SpreadsheetGear
-Imports AlraTix.ClsUtility.ClsUtil
-Imports AlraTix.ClsDb.ClsDb
-Imports AlraTix.ClsXls.ClsXls
 
 
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
