@@ -1,7 +1,7 @@
 Imports SpreadsheetGear
 Imports SpreadsheetGear.Windows.Forms
 
-''' <summary>Issue: extract the mapped cells into the target workbook, the trial limit, and export.</summary>
+''' <summary>Extract the mapped cells into the target workbook, the trial limit, and export.</summary>
 Public Class ExtractTests
     Private Shared ReadOnly Property Tgt As IWorksheet
         Get

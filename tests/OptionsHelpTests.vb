@@ -1,4 +1,4 @@
-''' <summary>Issue: option groups, view and window menus, and Help (about, usage, registration).</summary>
+''' <summary>Option groups, view and window menus, and Help (about, usage, registration).</summary>
 Public Class OptionsHelpTests
     <Fact>
     Public Sub OptionGroupsCheckOneItemInMenuAndToolbarAndComeBackAfterARestart()

@@ -1,7 +1,7 @@
 Imports SpreadsheetGear
 Imports SpreadsheetGear.Windows.Forms
 
-''' <summary>Issue: position mappings — set, delete, view, back up and restore, and the ClsMain rules under them.</summary>
+''' <summary>Position mappings — set, delete, view, back up and restore, and the ClsMain rules under them.</summary>
 Public Class PositionTests
     Private Shared ReadOnly Property Src As WorkbookView
         Get

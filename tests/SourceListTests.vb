@@ -1,6 +1,6 @@
 Imports SpreadsheetGear
 
-''' <summary>Issue: the source file list — add, remove, show the chosen file, copy/paste/clear a mapping, menu states.</summary>
+''' <summary>The source file list — add, remove, show the chosen file, copy/paste/clear a mapping, menu states.</summary>
 Public Class SourceListTests
     Private Shared ReadOnly Property Grid As DataGridView
         Get

@@ -1,7 +1,7 @@
 Imports SpreadsheetGear
 Imports SpreadsheetGear.Windows.Forms
 
-''' <summary>Issue: tools of the source workbook — insert/delete rows and columns, save, cancel, auto-correct shifted rows and columns.</summary>
+''' <summary>Tools of the source workbook — insert/delete rows and columns, save, cancel, auto-correct shifted rows and columns.</summary>
 Public Class SourceToolTests
     Private Shared ReadOnly Property View As WorkbookView
         Get

@@ -1,7 +1,7 @@
 Imports SpreadsheetGear
 Imports SpreadsheetGear.Windows.Forms
 
-''' <summary>Issue: target workbook tools (numeric text to numbers, statistics) and editing in both views.</summary>
+''' <summary>Target workbook tools (numeric text to numbers, statistics) and editing in both views.</summary>
 Public Class TargetToolTests
     Private Shared ReadOnly Property View As WorkbookView
         Get
