@@ -384,7 +384,6 @@ Public Class ClsMain
 			' Only the first entry with this TC is removed.
 			DtPos.Rows.Remove(dr(0))
 			dr = Nothing
-			dr = Nothing
 		End If
 		PosStr = p0BkPosStrFromDt(DtPos)
 		DtPos.Dispose()
@@ -421,13 +420,12 @@ Public Class ClsMain
 		Dim dr As DataRow
 		Dim DtPos, DtTmp As DataTable
 		Dim DvPos As DataView
-		Dim i, j As Integer
+		Dim i As Integer
 		DtPos = Nothing
 		DtTmp = Nothing
 		dr = Nothing
 		DvPos = Nothing
 		i = 0
-		j = 0
 		sPos = Trim(PosStr)
 		Ary1 = Nothing
 		Ary2 = Nothing

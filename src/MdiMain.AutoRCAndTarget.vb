@@ -272,7 +272,6 @@ Partial Public Class MdiMain
         Dim BkRange As IRange = Nothing
         Dim BkArea As IRange = Nothing
 
-        Dim XRC As Integer = 0
         Dim XRs As Integer = 0
         Dim XCs As Integer = 0
 
@@ -343,7 +342,6 @@ Partial Public Class MdiMain
 
         Dim Dt3 As DataTable = Nothing
         Dim sIdx As Integer = 0
-        Dim sIdx1 As Integer = 0
 
         Dim vFilter As String = ""
         Dim iRow As Integer = 0
@@ -509,7 +507,6 @@ Partial Public Class MdiMain
 
         Dim BkRange As IRange = Nothing
         Dim BkArea As IRange = Nothing
-        Dim XRC As Integer = 0
         Dim XRs As Integer = 0
         Dim XCs As Integer = 0
 

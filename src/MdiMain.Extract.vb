@@ -10,7 +10,7 @@ Partial Public Class MdiMain
 	
 	Public Sub ExecDeletePos()
 		
-		Dim Lc, Lr, Lw As Integer
+		Dim Lc, Lr As Integer
 		Dim S As StruBkPos
 		Dim TgtPos, LastPos As String
 		Dim DvRn As DataRow
@@ -62,7 +62,7 @@ Partial Public Class MdiMain
 	
 	Public Sub ExecViewPos()
 		
-		Dim Lc, Lr, Lw As Integer
+		Dim Lc, Lr As Integer
 		Dim S, T As StruBkPos
 		Dim SrcPos As String
 		Dim DvRn As DataRow
@@ -352,7 +352,7 @@ Partial Public Class MdiMain
 	Public Sub ExecDoExtract()
 		
 		Dim DlgExitCode As EnumDlgExitCode
-		Dim CRow, MaxRows, Lr, Lw As Integer
+		Dim CRow, MaxRows, Lr As Integer
 		Dim MsgStr As String
 		Dim FrmCancel As FrmCancel
 		Dim SrcFile As String
@@ -365,7 +365,6 @@ Partial Public Class MdiMain
 		FrmCancel = Nothing
 		
 		CRow = 0
-		Lw = 0
 		Lr = 0
 		
 		'转到目标工作簿
@@ -488,7 +487,6 @@ Partial Public Class MdiMain
 		Dim IsExtOk As Boolean
 		Dim Lw As Integer = 0
 		Dim SrcPos, TgtPos As StruBkPos
-		Dim LastPos As String = ""
 		Dim RSrc As IRange = Nothing
 		Dim RTgt As IRange = Nothing
 		WbSrc = Nothing

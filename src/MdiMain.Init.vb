@@ -47,7 +47,6 @@ Partial Public Class MdiMain
     Private WithEvents MTPMain As ClsMTPClicker
 #Enable Warning IDE1006 ' 命名樣式
     Sub InitMe()
-        Dim StrMsg As String = ""
         Me.MTPMain = New ClsMTPClicker
         Me.MTPMain.AddClickHandler(MnusMain, "")
         Me.MTPMain.AddClickHandler(TlbsMain, "")

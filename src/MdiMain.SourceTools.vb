@@ -29,8 +29,6 @@ Partial Public Class MdiMain
     Public Sub ToolBkSrcSave()
 
         Dim TRCnt As Integer = 0
-        Dim TOneRowNo As Integer = 0
-        Dim TOneColNo As Integer = 0
         Dim DrSrcFile As DataRow = Nothing
         Dim TxtMsgDo As String = ""
 
@@ -68,10 +66,7 @@ Partial Public Class MdiMain
         Dim TColN As Integer = 0
         Dim IX As Integer = 0
         Dim DtTmpRange As DataTable = Nothing 'R1、C1、R2、C2分别是源区行列起止号
-        Dim DtTmpRange1 As DataTable = Nothing '为R2 > R1创建的另一版本（包含源区）
-        Dim DvTmpRange As DataView = Nothing
         Dim DrTmpRange As DataRow = Nothing
-        Dim UBd As Integer = 0
 
         TRowN = Rn.Row + 1
         TColN = Rn.Column + 1
@@ -146,8 +141,6 @@ Partial Public Class MdiMain
         Dim DtTmpRange1 As DataTable = Nothing '为仍多于一个单元格的定位区创建的另一版本（包含定位区）
         Dim DvTmpRange As DataView = Nothing
         Dim IX As Integer = 0
-        Dim R1 As Integer = 0 '开始行号
-        Dim R2 As Integer = 0 '最后行号
         Dim TRowN As Integer = 0
         Dim TColN As Integer = 0
 
@@ -219,11 +212,7 @@ Partial Public Class MdiMain
         Dim RngTmp As SpreadsheetGear.IRange = Nothing
         Dim DrTmpRange As DataRow = Nothing '定位区
         Dim DtTmpRange As DataTable = Nothing 'R1、C1、R2、C2分别是定位区行列起止号
-        Dim DtTmpRange1 As DataTable = Nothing '为R2 > R1创建的另一版本（包含定位区）
-        Dim DvTmpRange As DataView = Nothing
         Dim IX As Integer = 0
-        Dim R1 As Integer = 0 '开始行号
-        Dim R2 As Integer = 0 '最后行号
         Dim TRowN As Integer = 0
         Dim TColN As Integer = 0
 
@@ -292,8 +281,6 @@ Partial Public Class MdiMain
         Dim DtTmpRange1 As DataTable = Nothing '为仍多于一个单元格的定位区创建的另一版本（包含定位区）
         Dim DvTmpRange As DataView = Nothing
         Dim IX As Integer = 0
-        Dim R1 As Integer = 0 '开始行号
-        Dim R2 As Integer = 0 '最后行号
         Dim TRowN As Integer = 0
         Dim TColN As Integer = 0
 
@@ -357,10 +344,7 @@ Partial Public Class MdiMain
     Public Sub ToolBkSrcCancel()
 
         Dim TRCnt As Integer = 0
-        Dim TOneRowNo As Integer = 0
-        Dim TOneColNo As Integer = 0
         Dim DrSrcFile As DataRow = Nothing
-        Dim TxtMsgDo As String = ""
 
         FrmBkSrc.Focus()
         TRCnt = FrmSrcFile.GrdSrcFile.SelectedRows.Count
@@ -379,7 +363,6 @@ Partial Public Class MdiMain
         Dim DrSrcFile As DataRow = Nothing
         Dim RTmp As ClsMain.EnumDlgExitCode
         Dim X As Integer = 0
-        Dim IX As Integer = 0
         Dim TxtTypeTitle As String
         Dim TRCnt As Integer = 0
         Dim RngTmp As SpreadsheetGear.IRange = Nothing

@@ -38,8 +38,6 @@ Partial Public Class MdiMain
         Dim H1 As Integer = 0
         Dim W2 As Integer = 0
         Dim H2 As Integer = 0
-        Dim iTop4 As Integer = 0
-        Dim iMenu As Integer = 0
 
         ' This leaves a 2-pixel margin on each side.
         W = ClientSize.Width - 2 - 2
@@ -228,7 +226,6 @@ Partial Public Class MdiMain
 
     Public Sub EditCopy()
         Dim DrSrcFile As DataRow = Nothing
-        Dim I As Integer = 0
         Dim J As Integer = 0
         Dim K As Integer = 0
         Dim FilePos As String = ""
@@ -447,9 +444,7 @@ Partial Public Class MdiMain
     Public Sub ExecRemoveSrcFile()
         Dim I As Integer = 0
         Dim J As Integer = 0
-        Dim StrT1 As String = ""
         Dim K As Integer = 0
-        Dim StrM As String = ""
         Dim DrS0 As DataRow = Nothing
         Dim DtT0 As DataTable = Nothing
         Dim DvT0 As DataView = Nothing
@@ -531,7 +526,6 @@ Partial Public Class MdiMain
         End Select
     End Sub
     Public Sub ExecSetPos()
-        Dim I As Integer = 0
         Dim J As Integer = 0
         Dim K As Integer = 0
         Dim DrSrcFile As DataRow = Nothing

@@ -65,20 +65,15 @@ Friend Class TFATDlgAlert
     Private Sub FitToDisplay()
         Dim arrS() As String = Nothing
         Dim CH, CW As Integer
-        Dim iTmpH As Double
-        Dim i, j, k, l, m, n, o, p, q As Integer
+        Dim i, m, n, o, p, q As Integer
         Dim GX As Graphics
         Dim SZ As SizeF
         Dim TF As StringFormat
-        Dim tmpStr As String = ""
         Dim iPos As Integer = 0
         Dim iTmp As Integer = 0
 
         i = 0
-        j = 0
         GX = Nothing
-
-        k = 0
 
         m = 0
         n = 0

@@ -87,7 +87,6 @@ Friend Class TFATDlgInput
     Private Sub FitToDisplay()
         Dim VTextLines() As String = Nothing
         Dim VI As Integer = 0
-        Dim VCurStr As String = ""
         Dim VSize As SizeF
         Dim VLeft As Integer = 0
         Dim VTop As Integer = 0
@@ -95,7 +94,6 @@ Friend Class TFATDlgInput
         Dim VMaxLineWidth As Integer
         Dim VMaxWorkAreaWidth As Integer
         Dim VWidth1, VHeight1 As Integer
-        Dim VColumnWidth As Integer
         Dim VMaxWorkAreaHeight As Integer
         Dim VNeedHeight As Integer
         Dim VStringFormat As StringFormat = Nothing
