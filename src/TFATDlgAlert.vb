@@ -154,8 +154,6 @@ Friend Class TFATDlgAlert
 
         arrS = Nothing
 
-        arrS = Nothing
-
         n = Windows.Forms.Screen.PrimaryScreen.WorkingArea.Height * 2 / 3
 
         GX = LblMsgPrompt.CreateGraphics
@@ -187,7 +185,6 @@ Friend Class TFATDlgAlert
         GX.Dispose()
         GX = Nothing
 
-        arrS = Nothing
         arrS = Nothing
 
         ' The height only grows. Rows 0, 2 and 3 add 42, and the result is capped at two thirds of

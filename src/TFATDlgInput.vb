@@ -165,9 +165,6 @@ Friend Class TFATDlgInput
         End Select
         VTextLines = Nothing
 
-        '复位(0)
-        VTextLines = Nothing
-
         '计算文本的行数，与行高度，是否需要调整高度
         '获得工作区域大小
         '高度
@@ -197,7 +194,6 @@ Friend Class TFATDlgInput
         Next
         VG.Dispose() '释放临时的图形上下文
         VG = Nothing
-        VTextLines = Nothing
         VTextLines = Nothing
 
         Select Case VNeedHeight <= LblMsgPrompt.Height '不需要调整大小
