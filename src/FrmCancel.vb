@@ -3,11 +3,11 @@
 ''' </summary>
 Public Class FrmCancel
     Public CancelClicked As Boolean = False
-    Private Sub TFBTFrmCancel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmCancel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         CancelClicked = False
     End Sub
 
-    Private Sub TFBTFrmCancel_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub FrmCancel_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         ' Chr(27) is Esc; KeyPreview lets the form catch it while the button has focus.
         If e.KeyChar = Chr(27) Then
             CancelClicked = True

@@ -9,11 +9,11 @@ Partial Public Class MdiMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Finds each key label of DtPb (Txt at SrcW/SrcR/SrcC, one-based) in the workbook at FileName.
+    ''' Finds each key label of DtTitlePos (Txt at SrcW/SrcR/SrcC, one-based) in the workbook at FileName.
     ''' It writes the found position to TgtW/TgtR/TgtC and the offset to DeltaR/DeltaC. It shifts
     ''' rows and columns only when every label has the same offset, and returns a message.
     ''' </summary>
-    Function ToolBkSrcAutoRCSub3(ByVal FileName As String, ByVal DtPb As System.Data.DataTable) As String
+    Function ToolBkSrcAutoRCSub3(ByVal FileName As String, ByVal DtTitlePos As System.Data.DataTable) As String
         Dim RsltMsg As String = "" '结果信息。
         Dim k As Integer = 0
         Dim K1 As Integer = 0
@@ -45,11 +45,11 @@ Partial Public Class MdiMain
                 Case MnuToolBkFormatDiff.Checked
                     '*******按源位置找到目标工作表与行列错动值*******
                     ' For　开始
-                    For k = 0 To DtPb.Rows.Count - 1
-                        SrcTxt = DtPb.Rows(k).Item("Txt")
-                        SrcPos.W = DtPb.Rows(k).Item("SrcW")
-                        SrcPos.R = DtPb.Rows(k).Item("SrcR")
-                        SrcPos.C = DtPb.Rows(k).Item("SrcC")
+                    For k = 0 To DtTitlePos.Rows.Count - 1
+                        SrcTxt = DtTitlePos.Rows(k).Item("Txt")
+                        SrcPos.W = DtTitlePos.Rows(k).Item("SrcW")
+                        SrcPos.R = DtTitlePos.Rows(k).Item("SrcR")
+                        SrcPos.C = DtTitlePos.Rows(k).Item("SrcC")
                         If Not ClsMain.p0BkPosIsValid(SrcPos, TgtIWorkbook) Then
                             ' The loop keeps going after a failure, but nothing resets RsltMsg, so
                             ' one bad row stops the shift.
@@ -66,7 +66,7 @@ Partial Public Class MdiMain
                                 If TgtR3 Is Nothing Then
                                     RsltMsg = "关键词无法找到，校正失败！"
                                 Else
-                                    Dr3 = DtPb.Rows(k)
+                                    Dr3 = DtTitlePos.Rows(k)
                                     Dr3.Item("TgtW") = .Index + 1
                                     ' SpreadsheetGear rows and columns are zero-based, while SrcR
                                     ' and SrcC are one-based, so one is added before comparing.
@@ -83,12 +83,12 @@ Partial Public Class MdiMain
 
                     If RsltMsg = "" Then
                         '偏移量的计算
-                        For k = 0 To DtPb.Rows.Count - 1
-                            Dr3 = DtPb.Rows(k)
+                        For k = 0 To DtTitlePos.Rows.Count - 1
+                            Dr3 = DtTitlePos.Rows(k)
                             Dr3.Item("DeltaR") = Dr3.Item("TgtR") - Dr3.Item("SrcR")
                             Dr3.Item("DeltaC") = Dr3.Item("TgtC") - Dr3.Item("SrcC")
                         Next
-                        Dv3 = New DataView(DtPb)
+                        Dv3 = New DataView(DtTitlePos)
                         Dv3.RowFilter = "(1=1)"
                         ReDim colNames01(0 To 1)
                         colNames01(0) = "DeltaR"
@@ -110,7 +110,7 @@ Partial Public Class MdiMain
                                 Case Is > 0
                                     '删除行
                                     For k = 0 To System.Math.Abs(DeltaRow) - 1
-                                        ' Shifts act on the sheet of the last DtPb row read,
+                                        ' Shifts act on the sheet of the last DtTitlePos row read,
                                         ' called once per unit of offset at the top-left cell.
                                         ' Rows are handled before columns.
                                         BkDeleteRow(TgtIWorkbook.Worksheets(SrcPos.W - 1), TgtIWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
@@ -158,11 +158,11 @@ Partial Public Class MdiMain
                         ' next.
                         RsltTgtFind = ""
 
-                        For k = 0 To DtPb.Rows.Count - 1
-                            SrcTxt = DtPb.Rows(k).Item("Txt")
-                            SrcPos.W = DtPb.Rows(k).Item("SrcW")
-                            SrcPos.R = DtPb.Rows(k).Item("SrcR")
-                            SrcPos.C = DtPb.Rows(k).Item("SrcC")
+                        For k = 0 To DtTitlePos.Rows.Count - 1
+                            SrcTxt = DtTitlePos.Rows(k).Item("Txt")
+                            SrcPos.W = DtTitlePos.Rows(k).Item("SrcW")
+                            SrcPos.R = DtTitlePos.Rows(k).Item("SrcR")
+                            SrcPos.C = DtTitlePos.Rows(k).Item("SrcC")
                             With TgtIWorkbook.Worksheets(K1)
                                 .Unprotect("")
                                 TgtR3 = .UsedRange.Find(SrcTxt, Nothing, FindLookIn.Values, _
@@ -172,7 +172,7 @@ Partial Public Class MdiMain
                                     ' failed. Later hits in the loop do not clear it.
                                     RsltTgtFind = "关键词无法找到，校正失败"
                                 Else
-                                    Dr3 = DtPb.Rows(k)
+                                    Dr3 = DtTitlePos.Rows(k)
                                     Dr3.Item("TgtW") = .Index + 1
                                     Dr3.Item("TgtR") = TgtR3.Row + 1
                                     Dr3.Item("TgtC") = TgtR3.Column + 1
@@ -186,12 +186,12 @@ Partial Public Class MdiMain
 
                         If RsltTgtFind = "" Then
                             '偏移量的计算
-                            For k = 0 To DtPb.Rows.Count - 1
-                                Dr3 = DtPb.Rows(k)
+                            For k = 0 To DtTitlePos.Rows.Count - 1
+                                Dr3 = DtTitlePos.Rows(k)
                                 Dr3.Item("DeltaR") = Dr3.Item("TgtR") - Dr3.Item("SrcR")
                                 Dr3.Item("DeltaC") = Dr3.Item("TgtC") - Dr3.Item("SrcC")
                             Next
-                            Dv3 = New DataView(DtPb)
+                            Dv3 = New DataView(DtTitlePos)
                             Dv3.RowFilter = "(1=1)"
                             ReDim colNames01(0 To 1)
                             colNames01(0) = "DeltaR"
@@ -346,7 +346,7 @@ Partial Public Class MdiMain
         Dim vFilter As String = ""
         Dim iRow As Integer = 0
         Dim iCol As Integer = 0
-        Dim zRow As String = ""
+        Dim zVal As String = ""
         Dim zTxt1 As String = ""
         Dim zTxt2 As String = ""
 
@@ -363,73 +363,73 @@ Partial Public Class MdiMain
                 .Unprotect("")
                 iRow = 9
                 iCol = 5
-                zRow = ""
+                zVal = ""
                 ' All output cells are cleared first, so no stale result is left behind when a
                 ' value is not computed again.
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 9 + 1
                 iCol = 4 + 1
-                zRow = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 10 + 1
                 iCol = 4 + 1
-                zRow = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 11 + 1
                 iCol = 4 + 1
-                zRow = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 12 + 1
                 iCol = 4 + 1
-                zRow = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
 
                 iRow = 13 + 1
                 iCol = 4 + 1
-                zRow = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 14 + 1
                 iCol = 4 + 1
-                zRow = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
 
                 For sIdx = 21 To 25
                     iRow = sIdx
                     iCol = 4 + 1
-                    zRow = ""
-                    CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                    zVal = ""
+                    CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                     iRow = sIdx
                     iCol = 5 + 1
-                    zRow = ""
-                    CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                    zVal = ""
+                    CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 Next
 
                 iRow = 9
                 iCol = 5
                 ' Appending "" turns a DBNull aggregate, as from an empty selection, into empty
                 ' text.
-                zRow = Dt3.Compute("SUM(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = Dt3.Compute("SUM(X)", "1=1") & ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 9 + 1
                 iCol = 4 + 1
-                zRow = Dt3.Compute("COUNT(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = Dt3.Compute("COUNT(X)", "1=1") & ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 10 + 1
                 iCol = 4 + 1
-                zRow = Dt3.Compute("AVG(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = Dt3.Compute("AVG(X)", "1=1") & ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 11 + 1
                 iCol = 4 + 1
-                zRow = Dt3.Compute("MIN(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = Dt3.Compute("MIN(X)", "1=1") & ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 12 + 1
                 iCol = 4 + 1
-                zRow = Dt3.Compute("MAX(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = Dt3.Compute("MAX(X)", "1=1") & ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 iRow = 13 + 1
                 iCol = 4 + 1
-                zRow = Dt3.Compute("STDEV(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                zVal = Dt3.Compute("STDEV(X)", "1=1") & ""
+                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
 
                 iRow = 13 + 1
                 iCol = 4 + 1
@@ -441,10 +441,10 @@ Partial Public Class MdiMain
                 zTxt2 = CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Value & ""
                 iRow = 14 + 1
                 iCol = 4 + 1
-                zRow = ""
+                zVal = ""
                 If zTxt1 <> "" And Val(zTxt2) <> 0 Then
-                    zRow = (Val(zTxt1) / Val(zTxt2)) * 100
-                    CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                    zVal = (Val(zTxt1) / Val(zTxt2)) * 100
+                    CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                 End If
 
                 For sIdx = 21 To 25
@@ -460,10 +460,10 @@ Partial Public Class MdiMain
                         vFilter = "X >= {Txt1} AND X < {Txt2}"
                         vFilter = vFilter.Replace("{Txt1}", CStr(CDbl(zTxt1)))
                         vFilter = vFilter.Replace("{Txt2}", CStr(CDbl(zTxt2)))
-                        zRow = Dt3.Compute("COUNT(X)", vFilter) & ""
+                        zVal = Dt3.Compute("COUNT(X)", vFilter) & ""
                         iRow = sIdx
                         iCol = 4 + 1
-                        CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                        CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                         iRow = sIdx
                         iCol = 4 + 1
                         zTxt1 = CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Value & ""
@@ -474,8 +474,8 @@ Partial Public Class MdiMain
                         iCol = 5 + 1
                         ' Bucket share of the total count in E10. For example, 3 of 12 gives 25.
                         If zTxt1 <> "" And Val(zTxt2) <> 0 Then
-                            zRow = (Val(zTxt1) / Val(zTxt2)) * 100
-                            CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zRow
+                            zVal = (Val(zTxt1) / Val(zTxt2)) * 100
+                            CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
                         End If
 
                     End If

@@ -600,10 +600,10 @@ Partial Public Class MdiMain
     Public Sub HelpAppUsage()
         ' Static keeps this value between calls, and it is passed to p0VBActivate together with
         ' the help document path.
-        Static _TH_WORDAPP_X As Integer = 0
+        Static vWordAppProcID As Integer = 0
         Dim vWordApp As String = ClsMain.p0GetAppPath() & "AlraTixReadMe.doc"
 
-        Call ClsMain.p0VBActivate(vWordApp, _TH_WORDAPP_X)
+        Call ClsMain.p0VBActivate(vWordApp, vWordAppProcID)
 
     End Sub
 

@@ -13,11 +13,11 @@ Partial Public Class MdiMain
 		Dim Lc, Lr As Integer
 		Dim S As StruBkPos
 		Dim TgtPos, LastPos As String
-		Dim DvRn As DataRow
+		Dim DrSrcFile As DataRow
 		
 		TgtPos = ""
 		LastPos = ""
-		DvRn = Nothing
+		DrSrcFile = Nothing
 		p0BkPosInit(S)
 		'转到目标工作簿
 		FrmBkTgt.Focus()
@@ -29,7 +29,7 @@ Partial Public Class MdiMain
 			Exit Sub
 		End If
 		Lr = FrmSrcFile.GrdSrcFile.SelectedRows(0).Index
-		DvRn = Me.DvSrcFile(Lr).Row
+		DrSrcFile = Me.DvSrcFile(Lr).Row
 		
 		'删除目标工作簿中的数据
 		S.W = 1
@@ -44,10 +44,10 @@ Partial Public Class MdiMain
 			End If
 			.ReleaseLock()
 		End With
-		TgtPos = DvRn.Item("FilePos") & ""
+		TgtPos = DrSrcFile.Item("FilePos") & ""
 		LastPos = TgtPos
 		Call p0BkPosRemoveValue(TgtPos, S)
-		DvRn.Item("FilePos") = IIf(TgtPos = "", System.DBNull.Value, TgtPos)
+		DrSrcFile.Item("FilePos") = IIf(TgtPos = "", System.DBNull.Value, TgtPos)
 		' An unchanged position string is taken to mean nothing was removed, so the refresh is
 		' skipped.
 		If LastPos = TgtPos Then
@@ -65,10 +65,10 @@ Partial Public Class MdiMain
 		Dim Lc, Lr As Integer
 		Dim S, T As StruBkPos
 		Dim SrcPos As String
-		Dim DvRn As DataRow
+		Dim DrSrcFile As DataRow
 		
 		SrcPos = ""
-		DvRn = Nothing
+		DrSrcFile = Nothing
 		
 		p0BkPosInit(T)
 		p0BkPosInit(S)
@@ -82,10 +82,10 @@ Partial Public Class MdiMain
 			Exit Sub
 		End If
 		Lr = FrmSrcFile.GrdSrcFile.SelectedRows(0).Index
-		DvRn = Me.DvSrcFile(Lr).Row
+		DrSrcFile = Me.DvSrcFile(Lr).Row
 		
 		'定位源工作簿的位置
-		SrcPos = DvRn.Item("FilePos") & ""
+		SrcPos = DrSrcFile.Item("FilePos") & ""
 		If SrcPos = "" Then
 			Call p0VBBeep()
 			Exit Sub
@@ -112,7 +112,7 @@ Partial Public Class MdiMain
 	
 	Public Sub ExecViewPosSub(ByVal S As StruBkPos, ByVal T As StruBkPos, Optional ByVal SleepSeconds As Double = 1)
 		
-		Dim L1, L2 As Integer
+		Dim SrcColorIndex, TgtColorIndex As Integer
 		
 		' Raised while the program itself moves the selection and changes cells, and lowered again
 		' after the locks are released.
@@ -130,14 +130,14 @@ Partial Public Class MdiMain
 					.Activate()
 					' Keeps the original colour index so the cell can be restored after the
 					' highlight, which uses colour index 3.
-					L1 = .Interior.ColorIndex
+					SrcColorIndex = .Interior.ColorIndex
 					.Interior.ColorIndex = 3
 				End With
 			End With
 			With FrmBkTgt.BkMain.ActiveWorkbook.Worksheets(T.W - 1)
 				With .Cells(T.R - 1, T.C - 1)
 					.Activate()
-					L2 = .Interior.ColorIndex
+					TgtColorIndex = .Interior.ColorIndex
 					.Interior.ColorIndex = 3
 				End With
 			End With
@@ -152,13 +152,13 @@ Partial Public Class MdiMain
 				.Worksheets(S.W - 1).WindowInfo.FreezePanes = False
 				
 				With .Worksheets(S.W - 1).Cells(S.R - 1, S.C - 1)
-					.Interior.ColorIndex = L1
+					.Interior.ColorIndex = SrcColorIndex
 				End With
 				
 			End With
 			With FrmBkTgt.BkMain.ActiveWorkbook.Worksheets(T.W - 1)
 				With .Cells(T.R - 1, T.C - 1)
-					.Interior.ColorIndex = L2
+					.Interior.ColorIndex = TgtColorIndex
 				End With
 			End With
 			
@@ -177,13 +177,13 @@ Partial Public Class MdiMain
 		' Static counter that increases on every call, even a cancelled one, so default names run
 		' AlraTixPos1.pos, AlraTixPos2.pos and so on.
 		Static SaveFileNameNo As Integer = 0
-		Dim DvRn As DataRow
+		Dim DrSrcFile As DataRow
 		Dim SrcPos As String
 		Dim FileDlg As SaveFileDialog
 		Dim FileDlgFilter As String
 		
 		SrcPos = ""
-		DvRn = Nothing
+		DrSrcFile = Nothing
 		FileDlgFilter = ""
 		
 		SaveFileNameNo = SaveFileNameNo + 1
@@ -196,8 +196,8 @@ Partial Public Class MdiMain
 			Exit Sub
 		End If
 		Lr = FrmSrcFile.GrdSrcFile.SelectedRows(0).Index
-		DvRn = Me.DvSrcFile(Lr).Row
-		SrcPos = Trim(DvRn.Item("FilePos") & "")
+		DrSrcFile = Me.DvSrcFile(Lr).Row
+		SrcPos = Trim(DrSrcFile.Item("FilePos") & "")
 		If SrcPos = "" Then
 			Call p0VBBeep()
 			Exit Sub
@@ -227,15 +227,15 @@ Partial Public Class MdiMain
 		
 		Dim FileDlg As OpenFileDialog
 		Dim FileDlgFilter As String
-		Dim Lc, Lr, Lw, L1 As Integer
+		Dim Lc, Lr, Lw, AnswerNo As Integer
 		Dim MsgStr, SaveStr, PosStr As String
-		Dim DvRn As DataRow
+		Dim DrSrcFile As DataRow
 		
 		FileDlgFilter = ""
 		SaveStr = ""
-		DvRn = Nothing
+		DrSrcFile = Nothing
 		MsgStr = ""
-		L1 = 0
+		AnswerNo = 0
 		PosStr = ""
 		'转到源文件表单
 		FrmSrcFile.Focus()
@@ -258,10 +258,10 @@ Partial Public Class MdiMain
 		End If
 		MsgStr = "    是否将读出的『位置关系定义』应用到所有源文件还是当前选中的源文件？请选择："
 		MsgStr = MsgStr & "【全部】－应用到所有源文件；【当前】应用到当前选中的源文件；【取消】取消本次操作。"
-		L1 = p0Alert(MsgStr, "所有(&A);当前(&U);取消(&C)", EnumMsgIcon.IconInformation, 1, "提示")
+		AnswerNo = p0Alert(MsgStr, "所有(&A);当前(&U);取消(&C)", EnumMsgIcon.IconInformation, 1, "提示")
 		' Answer 1 applies the mapping to every source row and returns. Answer 2 falls through to
 		' the selected-row code below. Any other answer cancels.
-		Select Case L1
+		Select Case AnswerNo
 			Case 1
 				Lw = DtSrcFile.Rows.Count
 				If Lw <= 0 Then
@@ -287,8 +287,8 @@ Partial Public Class MdiMain
 			Exit Sub
 		End If
 		Lr = FrmSrcFile.GrdSrcFile.SelectedRows(0).Index
-		DvRn = Me.DvSrcFile(Lr).Row
-		DvRn.Item("FilePos") = IIf(SaveStr = "", System.DBNull.Value, SaveStr)
+		DrSrcFile = Me.DvSrcFile(Lr).Row
+		DrSrcFile.Item("FilePos") = IIf(SaveStr = "", System.DBNull.Value, SaveStr)
 		
 		FrmSrcFile.GrdSrcFile.Refresh()
 		

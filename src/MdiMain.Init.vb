@@ -177,15 +177,15 @@ Partial Public Class MdiMain
         DeInitMe()
     End Sub
     Private Sub MainForm_ResizeBegin(sender As Object, e As EventArgs) Handles Me.ResizeBegin
-        ResieEndIf = False
+        ResizeEndIf = False
     End Sub
     Private Sub MainForm_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
-        ResieEndIf = True
+        ResizeEndIf = True
         WindowAutoLayout()
     End Sub
 
     Private Sub MainForm_Resize(sender As Object, e As EventArgs) Handles Me.Resize
-        If ResieEndIf Then
+        If ResizeEndIf Then
             WindowAutoLayout()
         End If
     End Sub

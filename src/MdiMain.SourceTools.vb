@@ -429,37 +429,37 @@ Partial Public Class MdiMain
 
         Dim TxtTmpSplit() As String = Nothing
         Dim DrSrcFile As DataRow = Nothing
-        Dim DtPb As DataTable = Nothing
+        Dim DtTitlePos As DataTable = Nothing
         Dim FlgRC As Boolean
         Dim X As Integer = 0
-        Dim RAdZh As String = ""
+        Dim TxtMsgDo As String = ""
         Dim FoundRSub As SpreadsheetGear.IRange = Nothing
-        Dim TxtTmpPa As String = ""
+        Dim TxtTitleBare As String = ""
 
-        DtPb = Nothing
+        DtTitlePos = Nothing
         DrSrcFile = Nothing
         X = 0
         FlgRC = False
 
-        DtPb = New DataTable()
-        DtPb.Columns.Add("Txt", GetType(String))
-        DtPb.Columns.Add("SrcW", GetType(Integer))
-        DtPb.Columns.Add("SrcR", GetType(Integer))
-        DtPb.Columns.Add("SrcC", GetType(Integer))
-        DtPb.Columns.Add("TgtW", GetType(Integer))
-        DtPb.Columns.Add("TgtR", GetType(Integer))
-        DtPb.Columns.Add("TgtC", GetType(Integer))
-        DtPb.Columns.Add("DeltaR", GetType(Integer))
-        DtPb.Columns.Add("DeltaC", GetType(Integer))
+        DtTitlePos = New DataTable()
+        DtTitlePos.Columns.Add("Txt", GetType(String))
+        DtTitlePos.Columns.Add("SrcW", GetType(Integer))
+        DtTitlePos.Columns.Add("SrcR", GetType(Integer))
+        DtTitlePos.Columns.Add("SrcC", GetType(Integer))
+        DtTitlePos.Columns.Add("TgtW", GetType(Integer))
+        DtTitlePos.Columns.Add("TgtR", GetType(Integer))
+        DtTitlePos.Columns.Add("TgtC", GetType(Integer))
+        DtTitlePos.Columns.Add("DeltaR", GetType(Integer))
+        DtTitlePos.Columns.Add("DeltaC", GetType(Integer))
 
         FlgRC = True
         If FlgRC = True Then
-            TxtTmpPa = Trim(ItemTitle)
+            TxtTitleBare = Trim(ItemTitle)
             ' Spaces and separators are removed only for this emptiness test. An input made of
             ' nothing but them is refused with a beep.
-            TxtTmpPa = TxtTmpPa.Replace(" ", "")
-            TxtTmpPa = TxtTmpPa.Replace("、", "")
-            If TxtTmpPa = "" Then
+            TxtTitleBare = TxtTitleBare.Replace(" ", "")
+            TxtTitleBare = TxtTitleBare.Replace("、", "")
+            If TxtTitleBare = "" Then
                 FlgRC = False
                 p0VBBeep()
             End If
@@ -489,14 +489,14 @@ Partial Public Class MdiMain
                             FlgRC = False
                             Exit For
                         Else
-                            DrSrcFile = DtPb.NewRow()
+                            DrSrcFile = DtTitlePos.NewRow()
                             DrSrcFile.Item("Txt") = TxtTmpSplit(X)
                             ' Positions are 1-based. Only Txt and the Src columns are filled here.
                             ' The Tgt and Delta columns stay empty.
                             DrSrcFile.Item("SrcW") = UsdWs.Index + 1
                             DrSrcFile.Item("SrcR") = FoundRSub.Row + 1
                             DrSrcFile.Item("SrcC") = FoundRSub.Column + 1
-                            DtPb.Rows.Add(DrSrcFile)
+                            DtTitlePos.Rows.Add(DrSrcFile)
                             DrSrcFile = Nothing
                         End If
                     End If
@@ -509,41 +509,41 @@ Partial Public Class MdiMain
             If FlgRC = False Then
                 ' Relies on the grid selection the caller already checked.
                 DrSrcFile = Me.DvSrcFile(FrmSrcFile.GrdSrcFile.SelectedRows(0).Index).Row
-                RAdZh = "    无法在当前『源文件』（{FileName}）工作表中，找到部分或全部关键词『{ItemTitle}』，定位失败。"
-                RAdZh = RAdZh & "因此，『智能校正行列错动』无法继续！"
-                RAdZh = RAdZh.Replace("{FileName}", DrSrcFile.Item("FileName") & "")
-                RAdZh = RAdZh.Replace("{ItemTitle}", ItemTitle)
-                p0Alert(RAdZh, "确定(&O)", EnumMsgIcon.IconInformation, 1, "智能校正行列错动")
+                TxtMsgDo = "    无法在当前『源文件』（{FileName}）工作表中，找到部分或全部关键词『{ItemTitle}』，定位失败。"
+                TxtMsgDo = TxtMsgDo & "因此，『智能校正行列错动』无法继续！"
+                TxtMsgDo = TxtMsgDo.Replace("{FileName}", DrSrcFile.Item("FileName") & "")
+                TxtMsgDo = TxtMsgDo.Replace("{ItemTitle}", ItemTitle)
+                p0Alert(TxtMsgDo, "确定(&O)", EnumMsgIcon.IconInformation, 1, "智能校正行列错动")
             End If
 
         End If
 
         If FlgRC = True Then
-            If DtPb.Rows.Count <= 0 Then
+            If DtTitlePos.Rows.Count <= 0 Then
                 FlgRC = False
-                RAdZh = "没有输入正确的『栏目标题关键词』，『智能校正行列错动』无法继续！"
-                p0Alert(RAdZh, "确定(&O)", EnumMsgIcon.IconInformation, 1, "智能校正行列错动")
+                TxtMsgDo = "没有输入正确的『栏目标题关键词』，『智能校正行列错动』无法继续！"
+                p0Alert(TxtMsgDo, "确定(&O)", EnumMsgIcon.IconInformation, 1, "智能校正行列错动")
             End If
         End If
 
         If FlgRC = True Then
-            ToolBkSrcAutoRCSub2(DtPb)
+            ToolBkSrcAutoRCSub2(DtTitlePos)
         End If
 
-        ' ToolBkSrcAutoRCSub2 has finished with DtPb by now, since it runs within this call.
-        DtPb.Dispose()
-        DtPb = Nothing
+        ' ToolBkSrcAutoRCSub2 has finished with DtTitlePos by now, since it runs within this call.
+        DtTitlePos.Dispose()
+        DtTitlePos = Nothing
 
     End Sub
 
-    Public Sub ToolBkSrcAutoRCSub2(ByVal DtPb As DataTable)
+    Public Sub ToolBkSrcAutoRCSub2(ByVal DtTitlePos As DataTable)
 
         Dim BkTmpPathFileName As String = ""
         Dim FrmBoxCancel As FrmCancel = Nothing
         Dim X As Integer = 0
         Dim CntFile As Integer = 0
         Dim TxtMsgDoMd As String = ""
-        Dim FwBody As String = ""
+        Dim RsltMsg As String = ""
 
         BkTmpPathFileName = ""
         FrmBoxCancel = Nothing
@@ -579,9 +579,9 @@ Partial Public Class MdiMain
                     Exit For
                 End If
             End With
-            FwBody = ToolBkSrcAutoRCSub3(BkTmpPathFileName, DtPb)
+            RsltMsg = ToolBkSrcAutoRCSub3(BkTmpPathFileName, DtTitlePos)
             ' An empty result is stored as DBNull, so the cell shows blank.
-            FrmSrcFile.GrdSrcFile.Rows(X).Cells("ClFileMsg").Value = IIf(FwBody = "", DBNull.Value, FwBody)
+            FrmSrcFile.GrdSrcFile.Rows(X).Cells("ClFileMsg").Value = IIf(RsltMsg = "", DBNull.Value, RsltMsg)
         Next X
         FrmBoxCancel.Dispose()
         FrmBoxCancel = Nothing

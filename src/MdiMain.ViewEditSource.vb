@@ -376,7 +376,7 @@ Partial Public Class MdiMain
         Dim FileName As String = ""
         Dim FilterStr As String
         Dim I As Integer = 0
-        Dim Sitn As Integer = 0
+        Dim R0Index As Integer = 0
         Dim K As Integer = 0
         Dim DrS0 As DataRow = Nothing
         Dim R1() As DataRow = Nothing
@@ -429,12 +429,12 @@ Partial Public Class MdiMain
                 If R0 IsNot Nothing Then
                     ' A fresh DataView has no sort or filter, so the table index of the row is
                     ' also its grid row.
-                    Sitn = DtSrcFile.Rows.IndexOf(R0)
+                    R0Index = DtSrcFile.Rows.IndexOf(R0)
                     DvSrcFile = New DataView(DtSrcFile)
                     FrmSrcFile.GrdSrcFile.DataSource = DvSrcFile
                     FrmSrcFile.GrdSrcFile.ClearSelection()
-                    FrmSrcFile.GrdSrcFile.Rows(Sitn).Selected = True
-                    FrmSrcFile.GrdSrcFile.CurrentCell = FrmSrcFile.GrdSrcFile.Rows(Sitn).Cells(0)
+                    FrmSrcFile.GrdSrcFile.Rows(R0Index).Selected = True
+                    FrmSrcFile.GrdSrcFile.CurrentCell = FrmSrcFile.GrdSrcFile.Rows(R0Index).Cells(0)
                     FrmSrcFile.GrdSrcFile.Refresh()
                     FrmSrcFile.GrdSrcFile.Focus()
                 End If

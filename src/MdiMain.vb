@@ -31,7 +31,7 @@ Partial Public Class MdiMain
     ''' <summary>
     ''' Starts False, so no resize is needed until code explicitly sets it.
     ''' </summary>
-    Private ResieEndIf As Boolean = False                                               '[Boolean]コントロールサイズ調整の必要性FLG true:リサイズ必要 / false:リサイズ不要
+    Private ResizeEndIf As Boolean = False                                               '[Boolean]コントロールサイズ調整の必要性FLG true:リサイズ必要 / false:リサイズ不要
 
     'アプリケーション連携
     Public AppRegistIf As Boolean = False                                               '[Boolean]主キー登録用エディタ呼び出し中のフラグ

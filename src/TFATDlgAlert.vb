@@ -63,38 +63,38 @@ Friend Class TFATDlgAlert
     End Sub
 
     Private Sub FitToDisplay()
-        Dim arrS() As String = Nothing
-        Dim CH, CW As Integer
-        Dim i, m, n, o, p, q As Integer
+        Dim TextLines() As String = Nothing
+        Dim CharsFitted, LinesFilled As Integer
+        Dim i, MaxWidth, MaxHeight, Height1, MaxLineWidth, Width1 As Integer
         Dim GX As Graphics
         Dim SZ As SizeF
-        Dim TF As StringFormat
+        Dim StrFormat As StringFormat
         Dim iPos As Integer = 0
-        Dim iTmp As Integer = 0
+        Dim NeedHeight As Integer = 0
 
         i = 0
         GX = Nothing
 
-        m = 0
-        n = 0
-        o = 0
-        p = 0
-        q = 0
-        TF = Nothing
-        CH = 0
-        CW = 0
+        MaxWidth = 0
+        MaxHeight = 0
+        Height1 = 0
+        MaxLineWidth = 0
+        Width1 = 0
+        StrFormat = Nothing
+        CharsFitted = 0
+        LinesFilled = 0
 
         GX = LblMsgPrompt.CreateGraphics
 
-        arrS = Split(LblMsgPrompt.Text, vbNewLine)
+        TextLines = Split(LblMsgPrompt.Text, vbNewLine)
 
-        ' Split always returns at least one element, so arrS(0) exists even for an empty prompt.
-        SZ = GX.MeasureString(arrS(0), LblMsgPrompt.Font)
-        p = SZ.Width
-        For i = 0 To arrS.Length - 1 Step 1
-            SZ = GX.MeasureString(arrS(i), LblMsgPrompt.Font)
-            If SZ.Width > p Then
-                p = SZ.Width
+        ' Split always returns at least one element, so TextLines(0) exists even for an empty prompt.
+        SZ = GX.MeasureString(TextLines(0), LblMsgPrompt.Font)
+        MaxLineWidth = SZ.Width
+        For i = 0 To TextLines.Length - 1 Step 1
+            SZ = GX.MeasureString(TextLines(i), LblMsgPrompt.Font)
+            If SZ.Width > MaxLineWidth Then
+                MaxLineWidth = SZ.Width
             End If
         Next i
 
@@ -103,14 +103,14 @@ Friend Class TFATDlgAlert
 
         ' Width limit example: a 1920-wide work area gives 1280 - 10 - 10 - 38 + 20 = 1242 with an
         ' icon.
-        m = Windows.Forms.Screen.PrimaryScreen.WorkingArea.Width * 2 / 3
+        MaxWidth = Windows.Forms.Screen.PrimaryScreen.WorkingArea.Width * 2 / 3
 
-        m = m - TbpMain.ColumnStyles(0).Width
-        m = m - TbpMain.ColumnStyles(2).Width
+        MaxWidth = MaxWidth - TbpMain.ColumnStyles(0).Width
+        MaxWidth = MaxWidth - TbpMain.ColumnStyles(2).Width
 
-        m = m - IIf(Not PicMsgIcon.Image Is Nothing, PnlMsgIcon.Width, 0) + 20
+        MaxWidth = MaxWidth - IIf(Not PicMsgIcon.Image Is Nothing, PnlMsgIcon.Width, 0) + 20
 
-        Select Case p <= LblMsgPrompt.Width
+        Select Case MaxLineWidth <= LblMsgPrompt.Width
             Case True
                 If InStr(LblMsgPrompt.Text, vbNewLine) > 0 Then
                     LblMsgPrompt.TextAlign = ContentAlignment.MiddleLeft
@@ -119,19 +119,19 @@ Friend Class TFATDlgAlert
                 End If
 
             Case Else
-                Select Case p <= m
+                Select Case MaxLineWidth <= MaxWidth
                     Case True
-                        q = p
-                        q = q + TbpMain.ColumnStyles(0).Width
-                        q = q + TbpMain.ColumnStyles(2).Width
+                        Width1 = MaxLineWidth
+                        Width1 = Width1 + TbpMain.ColumnStyles(0).Width
+                        Width1 = Width1 + TbpMain.ColumnStyles(2).Width
 
-                        q = q + IIf(Not PicMsgIcon.Image Is Nothing, PnlMsgIcon.Width, 0) + 20
+                        Width1 = Width1 + IIf(Not PicMsgIcon.Image Is Nothing, PnlMsgIcon.Width, 0) + 20
 
-                        Me.ClientSize = New Size(q, ClientSize.Height)
+                        Me.ClientSize = New Size(Width1, ClientSize.Height)
                     Case Else
                         ' Text wider than the limit is capped here and wraps. Me.Width includes
                         ' the border, while the branch above sets ClientSize.
-                        Me.Width = m
+                        Me.Width = MaxWidth
                 End Select
 
                 LblMsgPrompt.TextAlign = ContentAlignment.MiddleLeft
@@ -139,66 +139,66 @@ Friend Class TFATDlgAlert
 
         Select Case LblMsgPrompt.TextAlign
             Case ContentAlignment.MiddleLeft
-                For i = 0 To arrS.Length - 1 Step 1
-                    arrS(i) = Space(4) & Trim(arrS(i))
+                For i = 0 To TextLines.Length - 1 Step 1
+                    TextLines(i) = Space(4) & Trim(TextLines(i))
                 Next i
 
-                LblMsgPrompt.Text = Join(arrS, vbNewLine)
+                LblMsgPrompt.Text = Join(TextLines, vbNewLine)
             Case Else
-                For i = 0 To arrS.Length - 1 Step 1
-                    arrS(i) = Trim(arrS(i))
+                For i = 0 To TextLines.Length - 1 Step 1
+                    TextLines(i) = Trim(TextLines(i))
                 Next i
 
-                LblMsgPrompt.Text = Join(arrS, vbNewLine)
+                LblMsgPrompt.Text = Join(TextLines, vbNewLine)
         End Select
 
-        arrS = Nothing
+        TextLines = Nothing
 
-        n = Windows.Forms.Screen.PrimaryScreen.WorkingArea.Height * 2 / 3
+        MaxHeight = Windows.Forms.Screen.PrimaryScreen.WorkingArea.Height * 2 / 3
 
         GX = LblMsgPrompt.CreateGraphics
 
-        arrS = Split(LblMsgPrompt.Text, vbNewLine)
+        TextLines = Split(LblMsgPrompt.Text, vbNewLine)
 
-        For i = 0 To arrS.Length - 1 Step 1
-            Select Case Trim(arrS(i)).Equals("")
+        For i = 0 To TextLines.Length - 1 Step 1
+            Select Case Trim(TextLines(i)).Equals("")
                 Case False
-                    SZ = GX.MeasureString(arrS(i), LblMsgPrompt.Font)
-                    ' Line height comes from the first non-blank line. If every line is blank, o
+                    SZ = GX.MeasureString(TextLines(i), LblMsgPrompt.Font)
+                    ' Line height comes from the first non-blank line. If every line is blank, Height1
                     ' stays 0.
-                    o = SZ.Height + 2
+                    Height1 = SZ.Height + 2
                     Exit For
                 Case Else
             End Select
 
         Next i
 
-        iTmp = 0
-        For i = 0 To arrS.Length - 1 Step 1
-            SZ = New SizeF(LblMsgPrompt.Width, n)
-            SZ = GX.MeasureString(arrS(i), LblMsgPrompt.Font, SZ, TF, _
-            CH, CW)
+        NeedHeight = 0
+        For i = 0 To TextLines.Length - 1 Step 1
+            SZ = New SizeF(LblMsgPrompt.Width, MaxHeight)
+            SZ = GX.MeasureString(TextLines(i), LblMsgPrompt.Font, SZ, StrFormat, _
+            CharsFitted, LinesFilled)
 
-            iTmp = iTmp + IIf((CW <= 0), 1, CW) * (o + 2)
+            NeedHeight = NeedHeight + IIf((LinesFilled <= 0), 1, LinesFilled) * (Height1 + 2)
         Next i
 
         GX.Dispose()
         GX = Nothing
 
-        arrS = Nothing
+        TextLines = Nothing
 
         ' The height only grows. Rows 0, 2 and 3 add 42, and the result is capped at two thirds of
         ' the work-area height.
-        Select Case iTmp <= LblMsgPrompt.Height
+        Select Case NeedHeight <= LblMsgPrompt.Height
             Case True
             Case Else
-                o = iTmp
-                o = o + TbpMain.RowStyles(0).Height
-                o = o + TbpMain.RowStyles(2).Height
-                o = o + TbpMain.RowStyles(3).Height
-                o = o + Me.Height - Me.ClientSize.Height
+                Height1 = NeedHeight
+                Height1 = Height1 + TbpMain.RowStyles(0).Height
+                Height1 = Height1 + TbpMain.RowStyles(2).Height
+                Height1 = Height1 + TbpMain.RowStyles(3).Height
+                Height1 = Height1 + Me.Height - Me.ClientSize.Height
 
-                Me.Height = IIf(o >= n, n, o)
+                Me.Height = IIf(Height1 >= MaxHeight, MaxHeight, Height1)
         End Select
 
         iPos = Screen.PrimaryScreen.WorkingArea.Left + (Screen.PrimaryScreen.WorkingArea.Width - Me.Width) / 2
