@@ -366,42 +366,42 @@ Partial Public Class MdiMain
                 zVal = ""
                 ' All output cells are cleared first, so no stale result is left behind when a
                 ' value is not computed again.
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 9 + 1
                 iCol = 4 + 1
                 zVal = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 10 + 1
                 iCol = 4 + 1
                 zVal = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 11 + 1
                 iCol = 4 + 1
                 zVal = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 12 + 1
                 iCol = 4 + 1
                 zVal = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
 
                 iRow = 13 + 1
                 iCol = 4 + 1
                 zVal = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 14 + 1
                 iCol = 4 + 1
                 zVal = ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
 
                 For sIdx = 21 To 25
                     iRow = sIdx
                     iCol = 4 + 1
                     zVal = ""
-                    CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                    .Cells(iRow - 1, iCol - 1).Formula = zVal
                     iRow = sIdx
                     iCol = 5 + 1
                     zVal = ""
-                    CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                    .Cells(iRow - 1, iCol - 1).Formula = zVal
                 Next
 
                 iRow = 9
@@ -409,51 +409,51 @@ Partial Public Class MdiMain
                 ' Appending "" turns a DBNull aggregate, as from an empty selection, into empty
                 ' text.
                 zVal = Dt3.Compute("SUM(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 9 + 1
                 iCol = 4 + 1
                 zVal = Dt3.Compute("COUNT(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 10 + 1
                 iCol = 4 + 1
                 zVal = Dt3.Compute("AVG(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 11 + 1
                 iCol = 4 + 1
                 zVal = Dt3.Compute("MIN(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 12 + 1
                 iCol = 4 + 1
                 zVal = Dt3.Compute("MAX(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
                 iRow = 13 + 1
                 iCol = 4 + 1
                 zVal = Dt3.Compute("STDEV(X)", "1=1") & ""
-                CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                .Cells(iRow - 1, iCol - 1).Formula = zVal
 
                 iRow = 13 + 1
                 iCol = 4 + 1
                 ' Ratio of standard deviation to mean, read back from E14 and E11. For example, 2
                 ' / 8 * 100 = 25. It is skipped when the deviation is empty or the mean is zero.
-                zTxt1 = CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Value & ""
+                zTxt1 = .Cells(iRow - 1, iCol - 1).Value & ""
                 iRow = 10 + 1
                 iCol = 5
-                zTxt2 = CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Value & ""
+                zTxt2 = .Cells(iRow - 1, iCol - 1).Value & ""
                 iRow = 14 + 1
                 iCol = 4 + 1
                 zVal = ""
                 If zTxt1 <> "" And Val(zTxt2) <> 0 Then
                     zVal = (Val(zTxt1) / Val(zTxt2)) * 100
-                    CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                    .Cells(iRow - 1, iCol - 1).Formula = zVal
                 End If
 
                 For sIdx = 21 To 25
                     iRow = sIdx
                     iCol = 3
-                    zTxt1 = CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Value & ""
+                    zTxt1 = .Cells(iRow - 1, iCol - 1).Value & ""
                     iRow = sIdx
                     iCol = 4
-                    zTxt2 = CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Value & ""
+                    zTxt2 = .Cells(iRow - 1, iCol - 1).Value & ""
                     If IsNumeric(zTxt1) And IsNumeric(zTxt2) Then
                         ' The interval is half-open. A value equal to the upper bound D falls
                         ' outside this bucket.
@@ -463,19 +463,19 @@ Partial Public Class MdiMain
                         zVal = Dt3.Compute("COUNT(X)", vFilter) & ""
                         iRow = sIdx
                         iCol = 4 + 1
-                        CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                        .Cells(iRow - 1, iCol - 1).Formula = zVal
                         iRow = sIdx
                         iCol = 4 + 1
-                        zTxt1 = CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Value & ""
+                        zTxt1 = .Cells(iRow - 1, iCol - 1).Value & ""
                         iRow = 9 + 1
                         iCol = 4 + 1
-                        zTxt2 = CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Value & ""
+                        zTxt2 = .Cells(iRow - 1, iCol - 1).Value & ""
                         iRow = sIdx
                         iCol = 5 + 1
                         ' Bucket share of the total count in E10. For example, 3 of 12 gives 25.
                         If zTxt1 <> "" And Val(zTxt2) <> 0 Then
                             zVal = (Val(zTxt1) / Val(zTxt2)) * 100
-                            CType(.Cells(iRow - 1, iCol - 1), SpreadsheetGear.IRange).Formula = zVal
+                            .Cells(iRow - 1, iCol - 1).Formula = zVal
                         End If
 
                     End If
