@@ -354,7 +354,7 @@ Partial Public Class MdiMain
 		Dim DlgExitCode As EnumDlgExitCode
 		Dim CRow, MaxRows, Lr As Integer
 		Dim MsgStr As String
-		Dim FrmCancel As FrmCancel
+		Dim FrmBoxCancel As FrmCancel
 		Dim SrcFile As String
 		Dim ValStr As String = ""
 		Dim StartRow As Integer = 0
@@ -362,7 +362,7 @@ Partial Public Class MdiMain
 		MsgStr = ""
 		SrcFile = ""
 		MaxRows = 0
-		FrmCancel = Nothing
+		FrmBoxCancel = Nothing
 		
 		CRow = 0
 		Lr = 0
@@ -426,8 +426,8 @@ Partial Public Class MdiMain
 			End If
 		Next 
 		
-		FrmCancel = New FrmCancel
-		FrmCancel.Text = "正在提取"
+		FrmBoxCancel = New FrmCancel
+		FrmBoxCancel.Text = "正在提取"
 		MaxRows = 0
 		For CRow = 0 To Lr - 1
 			
@@ -438,10 +438,10 @@ Partial Public Class MdiMain
 			
 			' Lets the cancel form process Esc and button clicks between files.
 			System.Windows.Forms.Application.DoEvents()
-			With FrmCancel
+			With FrmBoxCancel
 				.LblCancelMsg.Text = MsgStr
 				If CRow = 0 Then
-					FrmCancel.FitToDisplay()
+					FrmBoxCancel.FitToDisplay()
 				End If
 				.Show()
 				.LblCancelMsg.Refresh()
@@ -459,8 +459,8 @@ Partial Public Class MdiMain
 			FrmSrcFile.GrdSrcFile.Rows(CRow).Cells("ClFileMsg").Value = _
 				IIf(ValStr = "", "提取成功", "提取失败，原因：" & ValStr)
 		Next 
-		FrmCancel.Dispose()
-		FrmCancel = Nothing
+		FrmBoxCancel.Dispose()
+		FrmBoxCancel = Nothing
 		
 		StbMdbInfo.Text = "就绪"
 		FrmSrcFile.GrdSrcFile.Refresh()
