@@ -18,7 +18,7 @@ Partial Public Class MdiMain
         Dim k As Integer = 0
         Dim K1 As Integer = 0
         Dim DeltaRow As Integer = 0 '行（列）错动值，正表示删除行（列）对齐，负表示插入行（列）对齐。
-        Dim TgtIWorkbook As IWorkbook = Nothing
+        Dim TgtWorkbook As IWorkbook = Nothing
         Dim SrcPos As ClsMain.StruBkPos
         Dim SrcTxt As String = ""
         Dim RsltTgtFind As String = ""
@@ -30,7 +30,7 @@ Partial Public Class MdiMain
 
         If RsltMsg = "" Then
             Try
-                TgtIWorkbook = Factory.GetWorkbook(FileName)
+                TgtWorkbook = Factory.GetWorkbook(FileName)
             Catch exp As Exception
                 ' Any failure to open the file is reported as not being an Excel file.
                 RsltMsg = "不是Excel文件，无法校正。"
@@ -39,7 +39,7 @@ Partial Public Class MdiMain
         If RsltMsg = "" Then
             ' The structure and, later, each sheet are unprotected so that rows and columns can be
             ' inserted and deleted.
-            TgtIWorkbook.ProtectStructure = False
+            TgtWorkbook.ProtectStructure = False
 
             Select Case True
                 Case MnuToolBkFormatDiff.Checked
@@ -50,12 +50,12 @@ Partial Public Class MdiMain
                         SrcPos.W = DtTitlePos.Rows(k).Item("SrcW")
                         SrcPos.R = DtTitlePos.Rows(k).Item("SrcR")
                         SrcPos.C = DtTitlePos.Rows(k).Item("SrcC")
-                        If Not ClsMain.p0BkPosIsValid(SrcPos, TgtIWorkbook) Then
+                        If Not ClsMain.p0BkPosIsValid(SrcPos, TgtWorkbook) Then
                             ' The loop keeps going after a failure, but nothing resets RsltMsg, so
                             ' one bad row stops the shift.
                             RsltMsg = "工作表无法找到，校正失败！"
                         Else
-                            With TgtIWorkbook.Worksheets(SrcPos.W - 1)
+                            With TgtWorkbook.Worksheets(SrcPos.W - 1)
                                 .Unprotect("")
                                 ' The match may be part of the cell text and ignores case. The
                                 ' first hit in row order wins, so a short label can land on a
@@ -113,12 +113,12 @@ Partial Public Class MdiMain
                                         ' Shifts act on the sheet of the last DtTitlePos row read,
                                         ' called once per unit of offset at the top-left cell.
                                         ' Rows are handled before columns.
-                                        BkDeleteRow(TgtIWorkbook.Worksheets(SrcPos.W - 1), TgtIWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
+                                        BkDeleteRow(TgtWorkbook.Worksheets(SrcPos.W - 1), TgtWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
                                     Next
                                 Case Is < 0
                                     '插入行
                                     For k = 0 To System.Math.Abs(DeltaRow) - 1
-                                        BkInsertRow(TgtIWorkbook.Worksheets(SrcPos.W - 1), TgtIWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
+                                        BkInsertRow(TgtWorkbook.Worksheets(SrcPos.W - 1), TgtWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
                                     Next
                             End Select
 
@@ -128,18 +128,18 @@ Partial Public Class MdiMain
                                 Case Is > 0
                                     '删除列
                                     For k = 0 To System.Math.Abs(DeltaRow) - 1
-                                        BkDeleteCol(TgtIWorkbook.Worksheets(SrcPos.W - 1), TgtIWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
+                                        BkDeleteCol(TgtWorkbook.Worksheets(SrcPos.W - 1), TgtWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
                                     Next
                                 Case Is < 0
                                     '插入列
                                     For k = 0 To System.Math.Abs(DeltaRow) - 1
-                                        BkInsertCol(TgtIWorkbook.Worksheets(SrcPos.W - 1), TgtIWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
+                                        BkInsertCol(TgtWorkbook.Worksheets(SrcPos.W - 1), TgtWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
                                     Next
                             End Select
 
                             ' The file is saved only after a shift. Every other outcome closes it
                             ' unchanged.
-                            TgtIWorkbook.Save()
+                            TgtWorkbook.Save()
                             RsltMsg = "智能校正行列错动完毕！"
                         End If
 
@@ -153,7 +153,7 @@ Partial Public Class MdiMain
                     RsltMsg = ""
                     '*******逐个工作表找到行列错动值并校正*******
                     ' For　开始
-                    For K1 = 0 To TgtIWorkbook.Worksheets.Count - 1
+                    For K1 = 0 To TgtWorkbook.Worksheets.Count - 1
                         ' Reset for each sheet, so one sheet's failure does not carry over to the
                         ' next.
                         RsltTgtFind = ""
@@ -163,7 +163,7 @@ Partial Public Class MdiMain
                             SrcPos.W = DtTitlePos.Rows(k).Item("SrcW")
                             SrcPos.R = DtTitlePos.Rows(k).Item("SrcR")
                             SrcPos.C = DtTitlePos.Rows(k).Item("SrcC")
-                            With TgtIWorkbook.Worksheets(K1)
+                            With TgtWorkbook.Worksheets(K1)
                                 .Unprotect("")
                                 TgtR3 = .UsedRange.Find(SrcTxt, Nothing, FindLookIn.Values, _
                                                 LookAt.Part, SearchOrder.ByRows, SearchDirection.Next, False)
@@ -210,12 +210,12 @@ Partial Public Class MdiMain
                                     Case Is > 0
                                         '删除行
                                         For k = 0 To System.Math.Abs(DeltaRow) - 1
-                                            BkDeleteRow(TgtIWorkbook.Worksheets(SrcPos.W - 1), TgtIWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
+                                            BkDeleteRow(TgtWorkbook.Worksheets(SrcPos.W - 1), TgtWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
                                         Next
                                     Case Is < 0
                                         '插入行
                                         For k = 0 To System.Math.Abs(DeltaRow) - 1
-                                            BkInsertRow(TgtIWorkbook.Worksheets(SrcPos.W - 1), TgtIWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
+                                            BkInsertRow(TgtWorkbook.Worksheets(SrcPos.W - 1), TgtWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
                                         Next
                                 End Select
 
@@ -224,16 +224,16 @@ Partial Public Class MdiMain
                                     Case Is > 0
                                         '删除列
                                         For k = 0 To System.Math.Abs(DeltaRow) - 1
-                                            BkDeleteCol(TgtIWorkbook.Worksheets(SrcPos.W - 1), TgtIWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
+                                            BkDeleteCol(TgtWorkbook.Worksheets(SrcPos.W - 1), TgtWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
                                         Next
                                     Case Is < 0
                                         '插入列
                                         For k = 0 To System.Math.Abs(DeltaRow) - 1
-                                            BkInsertCol(TgtIWorkbook.Worksheets(SrcPos.W - 1), TgtIWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
+                                            BkInsertCol(TgtWorkbook.Worksheets(SrcPos.W - 1), TgtWorkbook.Worksheets(SrcPos.W - 1).Cells(0, 0))
                                         Next
                                 End Select
 
-                                TgtIWorkbook.Save()
+                                TgtWorkbook.Save()
                                 RsltTgtFind = "智能校正行列错动完毕"
                             End If
 
@@ -255,8 +255,8 @@ Partial Public Class MdiMain
             End Select
 
             ' Reached on every path once the workbook has opened.
-            TgtIWorkbook.Close()
-            TgtIWorkbook = Nothing
+            TgtWorkbook.Close()
+            TgtWorkbook = Nothing
         End If
 
         Return RsltMsg
